@@ -12,6 +12,25 @@ Module Connection
     Public lineFree As Boolean
     Public connectionState As Integer                       ' 0=disconnected, 1=connecting, 2=connected
 
+    ''' <summary>
+    ''' The states main2.setState shows. activate sets Syncing, and the DSP-ready timer sets active.
+    ''' </summary>
+    Public Enum ConnectionStates
+        disconnected = 0
+        Connecting = 1
+        Syncing = 2
+        active = 3
+    End Enum
+
+    ''' <summary>
+    ''' The same states under the names the timers use.
+    ''' </summary>
+    Public Enum State
+        Inactiva = ConnectionStates.disconnected
+        Conectado = ConnectionStates.Syncing
+        Leyendo = ConnectionStates.active
+    End Enum
+
     Public Sub connect()
         On Error Resume Next
         Dim Address As String = Trim(ipbox.Text)

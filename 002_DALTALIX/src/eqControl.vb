@@ -254,7 +254,7 @@ Public Class eqControl
             leftHandlers(i).TabIndex = i
             AddHandler leftHandlers(i).MouseDown, AddressOf startDrag
             AddHandler leftHandlers(i).MouseDown, AddressOf clickPoint
-            AddHandler leftHandlers(i).Click, AddressOf clickPoint
+            AddHandler leftHandlers(i).MouseClick, AddressOf clickPoint
         Next
     End Sub
 

@@ -319,7 +319,7 @@ Module eventHandlers
     Sub ConfiguraMicA1Change(ByVal Valor As Boolean)
         On Error Resume Next
         Dim OK As Integer
-        Dim Estado As tCierre
+        Dim Estado As mdlExpansionControl.tCierre
         ' i starts at 16 so that when Valor is False and the loop is skipped, the check below
         ' still locks or unlocks the closure GUI.
         Dim i As Integer = 16

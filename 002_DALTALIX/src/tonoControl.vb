@@ -187,6 +187,14 @@ Public Class tonoControl
     End Sub
 
     Public Event paramChanged(ByVal tono As Integer, ByVal param As Integer)
+
+    ''' <summary>
+    ''' The param values paramChanged reports, as eventHandlers.tonoParamChanged reads them.
+    ''' </summary>
+    Public Enum paramTono
+        gain = 2
+        mute = 4
+    End Enum
     ''' <summary>
     ''' The flag is set first, so it holds even if a control call fails.
     ''' </summary>
