@@ -41,7 +41,7 @@ Module Connection
             ' PFinish ends any session before PStart opens a new one. disconnect uses the same
             ' call.
             a.PFinish()
-            a.PStart(ipbox.Text, "2000")
+            a.PStart(Address, "2000")
             timers.timerConnect.Enabled = True
         Else
             ' 16 is the critical icon style.
