@@ -902,7 +902,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
     Public Sub PGetMP3(ByRef Reproduciendo As Boolean, ByRef Pista As Integer, ByRef NumPistas As Integer, ByRef Ok As Integer)
         On Error Resume Next
         'Dice el estado del MP3, es decir, si está reproduciendo o está parado.
-        If MP3Song Then
+        If stateMP3 Then
             'Está reproduciendo
             Reproduciendo = True
         Else
@@ -1732,7 +1732,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         Case P_GETTONO
             DatoInteger = CInt(DeCadenaANumero(mdlVarCobraNet.OID_Tono_Gain(dato.Parametros, 2), 16))
             RespuestaR = DevuelveDatosHMI(DatoInteger)
-            Resultado = CInt(aLevelTono(RespuestaR))
+            Resultado = CInt(aLevelTonoMaster(RespuestaR))
 
         Case P_GETTXSUBMAP
             DatoInteger = CInt(DeCadenaANumero(mdlVarCobraNet.OID_txSubMap(dato.Parametros, dato.Parametros2), 16))
@@ -1808,6 +1808,31 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
             DatoInteger = CInt(DeCadenaANumero(mdlVarCobraNet.OID_FrecuenciaTono(), 16))
             RespuestaR = DevuelveDatosHMI(DatoInteger)
             Resultado = CInt(aFreqTono(RespuestaR))
+            '********** compresores y limitadores: el valor del equipo, sin convertir**************
+        Case P_GET_COMPRESOR_THRESHOLD
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_ThresHold(dato.Parametros), 16)))
+        Case P_GET_COMPRESOR_RATIO
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_Ratio(dato.Parametros), 16)))
+        Case P_GET_COMPRESOR_ATTACK
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_Attack(dato.Parametros), 16)))
+        Case P_GET_COMPRESOR_RELEASE
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_Release(dato.Parametros), 16)))
+        Case P_GET_COMPRESOR_SOFTKNEE
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_SoftKnee(dato.Parametros), 16)))
+        Case P_GET_COMPRESOR_BYPASS
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Compressor_Bypass(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_THRESHOLD
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_ThresHold(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_RATIO
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_Ratio(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_ATTACK
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_Attack(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_RELEASE
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_Release(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_SOFTKNEE
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_SoftKnee(dato.Parametros), 16)))
+        Case P_GET_LIMITADOR_BYPASS
+            Resultado = DevuelveDatosHMI(CInt(DeCadenaANumero(mdlVarCobraNet.OID_Limiter_Bypass(dato.Parametros), 16)))
         Case Else
             Resultado = 0
         End Select

@@ -1812,7 +1812,7 @@ Module mdlVarCobraNet
     End Function
 
     ''' <summary>
-    ''' Rx selects the bundle and subCanalBundle the subchannel 1–8; (3, 1) gives "42200". Pairs
+    ''' Rx selects the bundle 1–8 and subCanalBundle the subchannel 1–8; (3, 1) gives "42200". Pairs
     ''' without a case below return an empty string.
     ''' </summary>
     Public Function OID_rxSubMap(ByVal Rx As Integer, ByVal subCanalBundle As Integer) As String
@@ -1902,6 +1902,90 @@ Module mdlVarCobraNet
                         OID_rxSubMap = rxSubMap7B4
                     Case 8
                         OID_rxSubMap = rxSubMap8B4
+                    Case Else
+                        OID_rxSubMap = ""
+                End Select
+            Case 5
+                Select Case subCanalBundle
+                    Case 1
+                        OID_rxSubMap = rxSubMap1B5
+                    Case 2
+                        OID_rxSubMap = rxSubMap2B5
+                    Case 3
+                        OID_rxSubMap = rxSubMap3B5
+                    Case 4
+                        OID_rxSubMap = rxSubMap4B5
+                    Case 5
+                        OID_rxSubMap = rxSubMap5B5
+                    Case 6
+                        OID_rxSubMap = rxSubMap6B5
+                    Case 7
+                        OID_rxSubMap = rxSubMap7B5
+                    Case 8
+                        OID_rxSubMap = rxSubMap8B5
+                    Case Else
+                        OID_rxSubMap = ""
+                End Select
+            Case 6
+                Select Case subCanalBundle
+                    Case 1
+                        OID_rxSubMap = rxSubMap1B6
+                    Case 2
+                        OID_rxSubMap = rxSubMap2B6
+                    Case 3
+                        OID_rxSubMap = rxSubMap3B6
+                    Case 4
+                        OID_rxSubMap = rxSubMap4B6
+                    Case 5
+                        OID_rxSubMap = rxSubMap5B6
+                    Case 6
+                        OID_rxSubMap = rxSubMap6B6
+                    Case 7
+                        OID_rxSubMap = rxSubMap7B6
+                    Case 8
+                        OID_rxSubMap = rxSubMap8B6
+                    Case Else
+                        OID_rxSubMap = ""
+                End Select
+            Case 7
+                Select Case subCanalBundle
+                    Case 1
+                        OID_rxSubMap = rxSubMap1B7
+                    Case 2
+                        OID_rxSubMap = rxSubMap2B7
+                    Case 3
+                        OID_rxSubMap = rxSubMap3B7
+                    Case 4
+                        OID_rxSubMap = rxSubMap4B7
+                    Case 5
+                        OID_rxSubMap = rxSubMap5B7
+                    Case 6
+                        OID_rxSubMap = rxSubMap6B7
+                    Case 7
+                        OID_rxSubMap = rxSubMap7B7
+                    Case 8
+                        OID_rxSubMap = rxSubMap8B7
+                    Case Else
+                        OID_rxSubMap = ""
+                End Select
+            Case 8
+                Select Case subCanalBundle
+                    Case 1
+                        OID_rxSubMap = rxSubMap1B8
+                    Case 2
+                        OID_rxSubMap = rxSubMap2B8
+                    Case 3
+                        OID_rxSubMap = rxSubMap3B8
+                    Case 4
+                        OID_rxSubMap = rxSubMap4B8
+                    Case 5
+                        OID_rxSubMap = rxSubMap5B8
+                    Case 6
+                        OID_rxSubMap = rxSubMap6B8
+                    Case 7
+                        OID_rxSubMap = rxSubMap7B8
+                    Case 8
+                        OID_rxSubMap = rxSubMap8B8
                     Case Else
                         OID_rxSubMap = ""
                 End Select

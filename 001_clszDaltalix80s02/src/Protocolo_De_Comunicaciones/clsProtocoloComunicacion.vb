@@ -309,6 +309,11 @@ el:
         TmrEnvio.Interval = TIEMPO_ENVIO
         TmrEnvio.Enabled = False
 
+        tmrEquipoDesconectado = New Timers.Timer
+        AddHandler tmrEquipoDesconectado.Elapsed, AddressOf DesconexionEquipo_Elapsed
+        tmrEquipoDesconectado.Interval = TIEMPODESCONEXION_POR_DEFECTO
+        tmrEquipoDesconectado.Enabled = False
+
         versionEquipo = ""
     End Sub
 
