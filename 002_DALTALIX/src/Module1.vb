@@ -596,12 +596,15 @@ Module Module1
         Catch ex As Exception
             ' Defaults: config 1 maps output j to j, config 2 reverses it (output 1 gets 16),
             ' config 3 sets every output to 0 and config 4 sets every output to 1. These defaults
-            ' are not written back to the file here.
+            ' are written to the file, so a later store of one config keeps the other three.
             For j As Integer = 1 To NUM_ROUTER_OUTPUTS
                 matrixConfigs(1, j) = j
                 matrixConfigs(2, j) = NUM_ROUTER_OUTPUTS - j + 1
                 matrixConfigs(3, j) = 0
                 matrixConfigs(4, j) = 1
+            Next
+            For i As Integer = 1 To NUM_CONFIGS
+                save("matrixconfig", i, 0, 0)
             Next
         End Try
 

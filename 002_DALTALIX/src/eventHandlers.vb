@@ -165,8 +165,9 @@ Module eventHandlers
             End If
         ElseIf param = 2 Then
             If outControls(canal).delay.getBypass Then
+                ' Bypass sends 0, as setAll does while the flag is set.
                 delay(canal, param) = 1
-
+                If main2.autoAssign.Checked = True Then a.PSetDatoDSP(OID_Delay_Delay(canal), 0, ok)
             Else
                 ' Clearing the flag resends the stored delay from delay(canal, 1).
                 delay(canal, param) = 0
