@@ -1,0 +1,90 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program once as Form1 starts it (Form1.Load runs Module1.initialize and shows main2)
+''' on a UI thread of its own, in a new working folder, with the device stand-in on 127.0.0.1:2000.
+''' Tests reach the window through UI, as a user would: typing, clicking buttons by their text.
+''' </summary>
+Public NotInheritable Class Programa
+    Public Shared ReadOnly Unidad As New UnidadDaltalix
+    Public Shared Carpeta As String
+    Private Shared iniciado As Boolean
+
+    Public Shared Sub Inicia()
+        If iniciado Then Return
+        iniciado = True
+        Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "daltalix-tests-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Carpeta)
+        Environment.CurrentDirectory = Carpeta
+        Unidad.Inicia()
+        Dim listo As New ManualResetEvent(False)
+        Dim hilo As New Thread(Sub()
+                                   Dim inicio As New Form1
+                                   inicio.Show()
+                                   listo.Set()
+                                   Application.Run()
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.IsBackground = True
+        hilo.Start()
+        listo.WaitOne()
+    End Sub
+
+    Public Shared Function UI(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(main2.Invoke(f), T)
+    End Function
+
+    Public Shared Sub UI(ByVal accion As Action)
+        main2.Invoke(accion)
+    End Sub
+
+    ''' <summary>Polls the condition on the UI thread until it holds or the time runs out.</summary>
+    Public Shared Function Espera(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 10) As Boolean
+        Dim limite As Date = Now.AddSeconds(segundos)
+        Do
+            If UI(condicion) Then Return True
+            Thread.Sleep(50)
+        Loop While Now < limite
+        Return False
+    End Function
+
+    Public Shared Function Estado() As String
+        Return UI(Function() main2.infoLabel.Text)
+    End Function
+
+    ''' <summary>A control of the window by its text, as the user sees it.</summary>
+    Public Shared Function Control(Of T As Control)(ByVal texto As String, Optional ByVal raiz As Control = Nothing) As T
+        For Each c As Control In If(raiz, main2).Controls
+            If TypeOf c Is T AndAlso c.Text = texto Then Return CType(c, T)
+            Dim dentro As T = Control(Of T)(texto, c)
+            If dentro IsNot Nothing Then Return dentro
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Waits for a dialog (message or input box) by its title and returns it.</summary>
+    Public Shared Function Dialogo(ByVal titulo As String) As Form
+        Dim encontrado As Form = Nothing
+        Espera(Function()
+                   encontrado = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = titulo AndAlso f.Visible)
+                   Return encontrado IsNot Nothing
+               End Function, 5)
+        Return encontrado
+    End Function
+
+    Public Shared Sub Pulsa(ByVal texto As String, Optional ByVal raiz As Control = Nothing)
+        UI(Sub() Control(Of Button)(texto, raiz).PerformClick())
+    End Sub
+
+    ''' <summary>Types 127.0.0.1, presses Conectar and waits for Activo and the read of all values.</summary>
+    Public Shared Sub Conecta()
+        Inicia()
+        If Estado() = "Activo" Then Return
+        UI(Sub() ipbox.Text = "127.0.0.1")
+        Pulsa("Conectar")
+        Assert.True(Espera(Function() main2.infoLabel.Text = "Activo", 60), "no Activo: " & Estado())
+        Assert.True(Espera(Function() Not timerLecturaDALTALIX.Enabled, 10))
+    End Sub
+End Class
