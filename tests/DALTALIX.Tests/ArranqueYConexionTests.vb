@@ -28,3 +28,72 @@ Public Class ArranqueYConexionTests
         Assert.Equal(estado, Programa.Estado())
     End Sub
 End Class
+
+Public Class ConexionTests
+    Private ReadOnly unidad As UnidadDaltalix = Programa.Unidad
+
+    Private Sub Desconecta()
+        Programa.Inicia()
+        If Programa.Estado() <> "Desconectado" Then Programa.Pulsa("Desconectar")
+        Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado"))
+    End Sub
+
+    <Fact>
+    Public Sub ConectarLlegaAActivoConLosValoresDelEquipo()
+        Desconecta()
+        unidad.Registro(Convert.ToInt32(OID_GananciaE(2), 16)) = CInt(aPV(-6))
+        unidad.Registro(Convert.ToInt32(OID_GananciaS(5), 16)) = CInt(aPV(4))
+        Dim estados As New List(Of String)
+        Dim registra As EventHandler = Sub() estados.Add(main2.infoLabel.Text)
+        Programa.UI(Sub() AddHandler main2.infoLabel.TextChanged, registra)
+        Programa.Conecta()
+        Programa.UI(Sub() RemoveHandler main2.infoLabel.TextChanged, registra)
+        Assert.Equal({"Conectando", "Sincronizando", "Activo"}, estados.ToArray())
+        Assert.Equal(-6, Programa.UI(Function() gni2.getLinController(2).Value))
+        Assert.Equal(4, Programa.UI(Function() gno2.getLinController(5).Value))
+        Assert.True(Programa.UI(Function() Programa.Control(Of Button)("M. Expansión").Enabled))
+        Assert.False(Programa.UI(Function() Programa.Control(Of Button)("Conectar").Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub DesconectarVuelveADesconectado()
+        Programa.Conecta()
+        Programa.Pulsa("Desconectar")
+        Assert.Equal("Desconectado", Programa.Estado())
+        Assert.True(Programa.UI(Function() Programa.Control(Of Button)("Conectar").Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub UnidadPerdidaPasaADesconectado()
+        Programa.Conecta()
+        unidad.Detiene()
+        Try
+            Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado", 30))
+        Finally
+            unidad.Inicia()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CargarEstadoLeeOtraVezLosValoresDelEquipo()
+        Programa.Conecta()
+        Dim ganancia As Double = Programa.UI(Function() gni2.getLinController(4).Value)
+        Programa.UI(Sub()
+                        main2.autoAssign.Checked = False
+                        gni2.getLinController(4).Value = ganancia + 3
+                    End Sub)
+        Programa.Pulsa("Cargar Estado DALTALIX")
+        Programa.UI(Sub() main2.autoAssign.Checked = True)
+        Assert.Equal(ganancia, Programa.UI(Function() gni2.getLinController(4).Value))
+        Assert.Equal(ganancia, Programa.UI(Function() inGains(4)))
+    End Sub
+
+    <Fact>
+    Public Sub VumetrosYMarcasDeSenalSiguenAlEquipo()
+        Programa.Conecta()
+        unidad.FijaVumetros(9000000)
+        Assert.True(Programa.Espera(Function() mat2.getLine(3).TitleColor = Drawing.Color.Red))
+        unidad.FijaVumetros(0)
+        Assert.True(Programa.Espera(Function() mat2.getLine(3).TitleColor = Drawing.Color.Gray))
+    End Sub
+End Class

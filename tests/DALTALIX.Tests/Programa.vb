@@ -57,7 +57,7 @@ Public NotInheritable Class Programa
     ''' <summary>A control of the window by its text, as the user sees it.</summary>
     Public Shared Function Control(Of T As Control)(ByVal texto As String, Optional ByVal raiz As Control = Nothing) As T
         For Each c As Control In If(raiz, main2).Controls
-            If TypeOf c Is T AndAlso c.Text = texto Then Return CType(c, T)
+            If TypeOf c Is T AndAlso c.Text = texto AndAlso (c.Visible OrElse Not c.Parent.Visible) Then Return CType(c, T)
             Dim dentro As T = Control(Of T)(texto, c)
             If dentro IsNot Nothing Then Return dentro
         Next
