@@ -74,6 +74,36 @@ Public NotInheritable Class Programa
         Return encontrado
     End Function
 
+    ''' <summary>Clicks a button whose handler opens a modal dialog, without waiting for it.</summary>
+    Public Shared Sub PulsaSinEsperar(ByVal texto As String)
+        UI(Sub() main2.BeginInvoke(Sub() Control(Of Button)(texto).PerformClick()))
+    End Sub
+
+    ''' <summary>Types the text into the dialog's entry box and presses its button.</summary>
+    Public Shared Sub Responde(ByVal titulo As String, ByVal texto As String, ByVal boton As String)
+        Dim d As Form = Dialogo(titulo)
+        Assert.NotNull(d)
+        UI(Sub()
+               Dim entrada As Control = d.Controls.OfType(Of TextBox)().FirstOrDefault()
+               If entrada Is Nothing Then entrada = Control(Of ComboBox)("", d)
+               entrada.Text = texto
+               Control(Of Button)(boton, d).PerformClick()
+           End Sub)
+    End Sub
+
+    ''' <summary>Closes the message box the program shows and returns its title.</summary>
+    Public Shared Function CierraAviso() As String
+        Dim aviso As Form = Nothing
+        Espera(Function()
+                   aviso = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox") AndAlso f.Visible)
+                   Return aviso IsNot Nothing
+               End Function, 10)
+        If aviso Is Nothing Then Return Nothing
+        Dim titulo As String = UI(Function() aviso.Text)
+        UI(Sub() aviso.Close())
+        Return titulo
+    End Function
+
     Public Shared Sub Pulsa(ByVal texto As String, Optional ByVal raiz As Control = Nothing)
         UI(Sub() Control(Of Button)(texto, raiz).PerformClick())
     End Sub
