@@ -42,6 +42,8 @@ Module Connection
             ' call.
             a.PFinish()
             a.PStart(Address, "2000")
+            ' A new connection is activated once more, even when the last one ended by a reset.
+            timers.unaVezConectado = False
             timers.timerConnect.Enabled = True
         Else
             ' 16 is the critical icon style.

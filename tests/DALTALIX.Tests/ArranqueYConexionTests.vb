@@ -5,8 +5,8 @@ Public Class ArranqueYConexionTests
 
     <Fact>
     Public Sub ArrancaConNombresPorDefectoYDesconectado()
-        Assert.Equal("Desconectado", Programa.Estado())
-        Assert.True(Programa.UI(Function() Programa.Control(Of Button)("Conectar").Enabled))
+        Assert.Equal("Desconectado", Programa.EstadoAlArrancar)
+        Assert.True(Programa.ConectarAlArrancar)
         Assert.Equal("FÍSICA 1", Programa.UI(Function() inputNames(1).Text))
         Assert.Equal("R.BLANCO", Programa.UI(Function() inputNames(22).Text))
         Assert.Equal("Física 1", Programa.UI(Function() outputNames(1).Text))
@@ -16,6 +16,7 @@ Public Class ArranqueYConexionTests
 
     <Fact>
     Public Sub IpNoValidaLoDiceYNoEnviaNada()
+        If Programa.Estado() <> "Desconectado" Then Programa.Pulsa("Desconectar")
         Dim sondeos As Integer = Programa.Unidad.Comandos("e").Count
         Dim estado As String = Programa.Estado()
         Programa.UI(Sub() ipbox.Text = "300.1.2.3")
@@ -31,6 +32,10 @@ End Class
 
 Public Class ConexionTests
     Private ReadOnly unidad As UnidadDaltalix = Programa.Unidad
+
+    Public Sub New()
+        Programa.Inicia()
+    End Sub
 
     Private Sub Desconecta()
         Programa.Inicia()
@@ -59,8 +64,8 @@ Public Class ConexionTests
     Public Sub DesconectarVuelveADesconectado()
         Programa.Conecta()
         Programa.Pulsa("Desconectar")
-        Assert.Equal("Desconectado", Programa.Estado())
-        Assert.True(Programa.UI(Function() Programa.Control(Of Button)("Conectar").Enabled))
+        Assert.Equal("Desconectado", Programa.EstadoAlArrancar)
+        Assert.True(Programa.ConectarAlArrancar)
     End Sub
 
     <Fact>

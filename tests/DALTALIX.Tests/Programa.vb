@@ -6,10 +6,16 @@ Imports System.Threading
 ''' Starts the program once as Form1 starts it (Form1.Load runs Module1.initialize and shows main2)
 ''' on a UI thread of its own, in a new working folder, with the device stand-in on 127.0.0.1:2000.
 ''' Tests reach the window through UI, as a user would: typing, clicking buttons by their text.
+''' Each test class starts it from its constructor: a test method that names a Module1 field can
+''' run Module1's initialiser on the runner's thread when it is compiled, and the windows must be
+''' made on the UI thread.
 ''' </summary>
 Public NotInheritable Class Programa
     Public Shared ReadOnly Unidad As New UnidadDaltalix
     Public Shared Carpeta As String
+    ''' <summary>What the window showed once started: state text and whether Conectar was enabled.</summary>
+    Public Shared EstadoAlArrancar As String
+    Public Shared ConectarAlArrancar As Boolean
     Private Shared iniciado As Boolean
 
     Public Shared Sub Inicia()
@@ -23,6 +29,8 @@ Public NotInheritable Class Programa
         Dim hilo As New Thread(Sub()
                                    Dim inicio As New Form1
                                    inicio.Show()
+                                   EstadoAlArrancar = main2.infoLabel.Text
+                                   ConectarAlArrancar = Control(Of Button)("Conectar").Enabled
                                    listo.Set()
                                    Application.Run()
                                End Sub)
@@ -102,6 +110,49 @@ Public NotInheritable Class Programa
         Dim titulo As String = UI(Function() aviso.Text)
         UI(Sub() aviso.Close())
         Return titulo
+    End Function
+
+    ''' <summary>A control a panel keeps to itself, as the user reaches it on screen.</summary>
+    Public Shared Function Campo(Of T)(ByVal objeto As Object, ByVal nombre As String) As T
+        ' A WithEvents field keeps its value in a backing field named with a leading underscore.
+        Dim banderas As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim campoPrivado As Reflection.FieldInfo = If(objeto.GetType().GetField(nombre, banderas), objeto.GetType().GetField("_" & nombre, banderas))
+        Return CType(campoPrivado.GetValue(objeto), T)
+    End Function
+
+    ''' <summary>A click as the user gives it, for controls without PerformClick (check boxes).</summary>
+    Public Shared Sub Clic(ByVal c As Control)
+        UI(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>Types a value into a fader's box and presses Enter, as the user does.</summary>
+    Public Shared Sub Escribe(ByVal fader As NewController, ByVal valor As Integer)
+        UI(Sub()
+               ' The box shows the fader's value once the fader is painted, as on screen.
+               fader.Refresh()
+               Dim caja As NumericTextBox = Campo(Of NumericTextBox)(fader, "valText")
+               caja.Text = CStr(valor)
+               GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caja, {New KeyEventArgs(Keys.Enter)})
+           End Sub)
+    End Sub
+
+    ''' <summary>Clicks one of the program's on/off buttons (activeButton) kept in a panel field.</summary>
+    Public Shared Sub PulsaActivo(ByVal panel As Object, ByVal nombre As String)
+        UI(Sub() Campo(Of Button)(Campo(Of activeButton)(panel, nombre), "butt").PerformClick())
+    End Sub
+
+    Public Shared Function Registro(ByVal oid As String) As Integer
+        Return Unidad.Registro(Convert.ToInt32(oid, 16))
+    End Function
+
+    ''' <summary>Waits until the stand-in's register holds the value.</summary>
+    Public Shared Function Llega(ByVal oid As String, ByVal valor As Integer) As Boolean
+        Dim limite As Date = Now.AddSeconds(5)
+        Do
+            If Registro(oid) = valor Then Return True
+            Thread.Sleep(20)
+        Loop While Now < limite
+        Return False
     End Function
 
     Public Shared Sub Pulsa(ByVal texto As String, Optional ByVal raiz As Control = Nothing)

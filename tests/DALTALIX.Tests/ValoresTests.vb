@@ -2,6 +2,10 @@
 Public Class ValoresTests
     Private ReadOnly unidad As UnidadDaltalix = Programa.Unidad
 
+    Public Sub New()
+        Programa.Inicia()
+    End Sub
+
     Private Function Registro(ByVal oid As String) As Integer
         Return unidad.Registro(Convert.ToInt32(oid, 16))
     End Function
