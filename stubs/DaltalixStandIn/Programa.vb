@@ -1,6 +1,7 @@
 ' Console start of the DALTALIX stand-in (see UnidadDaltalix.vb).
 ' Usage: DaltalixStandIn.exe [--meter RAW]
-' Console lines: "ADDR VALUE" sets a register (hex address), "cierre N 0|1" sets input closure N.
+' Console lines: "ADDR VALUE" sets a register (hex address), "ADDR" prints it, "cierre N 0|1" sets
+' input closure N, "estado" prints the monitor reply.
 Module Programa
     Sub Main(ByVal args() As String)
         Dim unidad As New UnidadDaltalix
@@ -16,6 +17,10 @@ Module Programa
                     unidad.CierreActivo(CInt(partes(1))) = partes(2) = "1"
                 ElseIf partes.Length = 2 Then
                     unidad.Registro(Convert.ToInt32(partes(0), 16)) = CInt(partes(1))
+                ElseIf partes.Length = 1 AndAlso partes(0) = "estado" Then
+                    Console.WriteLine(unidad.Responde("m@"))
+                ElseIf partes.Length = 1 Then
+                    Console.WriteLine(partes(0) & " = " & unidad.Registro(Convert.ToInt32(partes(0), 16)))
                 End If
             Catch ex As FormatException
                 Console.WriteLine("?")
