@@ -12,17 +12,14 @@ Public Class LibreriaConectada
 
     Public Sub New()
         Programa.Inicia()
-        Programa.Unidad.Registro(Direccion(OID_Compressor_ThresHold(3))) = Umbral
-        Programa.Unidad.Registro(Direccion(OID_Compressor_Ratio(3))) = Ratio
-        Programa.Unidad.Registro(Direccion(OID_Limiter_ThresHold(3))) = Umbral
-        Programa.Unidad.Registro(Direccion(OID_Limiter_Bypass(3))) = 1
+        For Each oid As String In {OID_Compressor_ThresHold(3), OID_Limiter_ThresHold(3)}
+            Programa.Unidad.Registro(Convert.ToInt32(oid, 16)) = Umbral
+        Next
+        Programa.Unidad.Registro(Convert.ToInt32(OID_Compressor_Ratio(3), 16)) = Ratio
+        Programa.Unidad.Registro(Convert.ToInt32(OID_Limiter_Bypass(3), 16)) = 1
         Equipo.PStart("127.0.0.1", "2000")
         Assert.True(Sincronizado(Equipo, 60))
     End Sub
-
-    Public Shared Function Direccion(ByVal oid As String) As Integer
-        Return Convert.ToInt32(oid, 16)
-    End Function
 
     Public Shared Function Sincronizado(ByVal equipo As clsDALTALIX, ByVal segundos As Integer) As Boolean
         Dim limite As Date = Now.AddSeconds(segundos)
@@ -127,7 +124,7 @@ Public Class LibreriaTests
     Public Sub TonoSeLeeEnLosMismosDecibelios()
         Dim valor, ok As Integer
         equipo.PSetTono(2, -12, ok)
-        Assert.True(LibreriaConectada.Espera(Function() unidad.Registro(LibreriaConectada.Direccion(OID_Tono_Gain(2, 2))) = CInt(aLevelTonoPuntoFijo(-12))))
+        Assert.True(Programa.Llega(OID_Tono_Gain(2, 2), CInt(aLevelTonoPuntoFijo(-12))))
         equipo.PGetTono(2, valor, ok)
         Assert.Equal(-12, valor)
         equipo.PSetTono(2, 0, ok)
@@ -139,7 +136,7 @@ Public Class LibreriaTests
     Public Sub SubmapRxDelBundle6()
         Dim valor, ok As Integer
         equipo.PSetRxSubMap(6, 3, 35, ok)
-        Assert.True(LibreriaConectada.Espera(Function() unidad.Registro(LibreriaConectada.Direccion(rxSubMap3B6)) = 35))
+        Assert.True(Programa.Llega(rxSubMap3B6, 35))
         equipo.PGetRxSubMap(6, 3, ok, valor)
         Assert.Equal(35, valor)
         Assert.Equal(equipo.OK, ok)

@@ -165,13 +165,14 @@ Public Class ModuloYEquipoTests
     <Fact>
     Public Sub AmplificadorAtenuador24VYRs485()
         Programa.Pulsa("M. Expansión")
-        Programa.Clic(Casilla("Monitor del Sistema"))
-        Programa.Clic(Casilla("Atenuadores"))
-        Programa.Clic(Casilla("Comunicaciones RS-485"))
+        Dim casillas() As String = {"Monitor del Sistema", "Atenuadores", "Comunicaciones RS-485"}
+        For Each texto As String In casillas
+            Programa.Clic(Casilla(texto))
+        Next
         Assert.True(Espera(Function() unidad.Amplificador AndAlso unidad.Atenuador24V AndAlso unidad.Rs485))
-        Programa.Clic(Casilla("Monitor del Sistema"))
-        Programa.Clic(Casilla("Atenuadores"))
-        Programa.Clic(Casilla("Comunicaciones RS-485"))
+        For Each texto As String In casillas
+            Programa.Clic(Casilla(texto))
+        Next
         Assert.True(Espera(Function() Not unidad.Amplificador AndAlso Not unidad.Atenuador24V AndAlso Not unidad.Rs485))
     End Sub
 

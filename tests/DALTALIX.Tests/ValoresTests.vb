@@ -6,10 +6,6 @@ Public Class ValoresTests
         Programa.Inicia()
     End Sub
 
-    Private Function Registro(ByVal oid As String) As Integer
-        Return unidad.Registro(Convert.ToInt32(oid, 16))
-    End Function
-
     <Fact>
     Public Sub PresetArchivoEnviaCompresorYLimitadorEnPuntoFijo()
         Programa.Conecta()
@@ -30,14 +26,14 @@ Public Class ValoresTests
         Programa.PulsaSinEsperar("Cargar Preset Archivo")
         Programa.Responde("Selección de Preset", archivo, "Open")
         Assert.NotNull(Programa.CierraAviso())
-        Assert.True(Programa.Espera(Function() Registro(OID_Limiter_Ratio(2)) = CInt(aRatioPuntoFijo(8))))
-        Assert.Equal(CInt(aThresHoldPuntoFijo(-20)), Registro(OID_Compressor_ThresHold(1)))
-        Assert.Equal(CInt(aRatioPuntoFijo(4)), Registro(OID_Compressor_Ratio(1)))
-        Assert.Equal(CInt(aAttackPuntoFijo(10)), Registro(OID_Compressor_Attack(1)))
-        Assert.Equal(CInt(aReleasePuntoFijo(100)), Registro(OID_Compressor_Release(1)))
-        Assert.Equal(CInt(aSoftKneePuntoFijo(2)), Registro(OID_Compressor_SoftKnee(1)))
-        Assert.Equal(CInt(aThresHoldPuntoFijo(-10)), Registro(OID_Limiter_ThresHold(2)))
-        Assert.Equal(CInt(aPV(-7)), Registro(OID_GananciaS(3)))
+        Assert.True(Programa.Llega(OID_Limiter_Ratio(2), CInt(aRatioPuntoFijo(8))))
+        Assert.Equal(CInt(aThresHoldPuntoFijo(-20)), Programa.Registro(OID_Compressor_ThresHold(1)))
+        Assert.Equal(CInt(aRatioPuntoFijo(4)), Programa.Registro(OID_Compressor_Ratio(1)))
+        Assert.Equal(CInt(aAttackPuntoFijo(10)), Programa.Registro(OID_Compressor_Attack(1)))
+        Assert.Equal(CInt(aReleasePuntoFijo(100)), Programa.Registro(OID_Compressor_Release(1)))
+        Assert.Equal(CInt(aSoftKneePuntoFijo(2)), Programa.Registro(OID_Compressor_SoftKnee(1)))
+        Assert.Equal(CInt(aThresHoldPuntoFijo(-10)), Programa.Registro(OID_Limiter_ThresHold(2)))
+        Assert.Equal(CInt(aPV(-7)), Programa.Registro(OID_GananciaS(3)))
         Assert.Equal(-7, Programa.UI(Function() gno2.getLinController(3).Value))
     End Sub
 
@@ -46,11 +42,11 @@ Public Class ValoresTests
         Programa.Conecta()
         Programa.Pulsa("S 1")
         Programa.UI(Sub() outControls(1).delay.setDelay(3))
-        Assert.True(Programa.Espera(Function() Registro(OID_Delay_Delay(1)) = 3))
+        Assert.True(Programa.Llega(OID_Delay_Delay(1), 3))
         Programa.Pulsa("Bypass", outControlForms(1))
-        Assert.True(Programa.Espera(Function() Registro(OID_Delay_Delay(1)) = 0))
+        Assert.True(Programa.Llega(OID_Delay_Delay(1), 0))
         Programa.Pulsa("Bypass", outControlForms(1))
-        Assert.True(Programa.Espera(Function() Registro(OID_Delay_Delay(1)) = 3))
+        Assert.True(Programa.Llega(OID_Delay_Delay(1), 3))
     End Sub
 
     <Fact>
