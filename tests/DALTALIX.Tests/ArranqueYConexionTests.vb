@@ -87,8 +87,11 @@ Public Class ConexionTests
                         main2.autoAssign.Checked = False
                         gni2.getLinController(4).Value = ganancia + 3
                     End Sub)
-        Programa.Pulsa("Cargar Estado DALTALIX")
-        Programa.UI(Sub() main2.autoAssign.Checked = True)
+        Try
+            Programa.Pulsa("Cargar Estado DALTALIX")
+        Finally
+            Programa.UI(Sub() main2.autoAssign.Checked = True)
+        End Try
         Assert.Equal(ganancia, Programa.UI(Function() gni2.getLinController(4).Value))
         Assert.Equal(ganancia, Programa.UI(Function() inGains(4)))
     End Sub

@@ -216,6 +216,9 @@ Public Class ModuloYEquipoTests
         Programa.PulsaSinEsperar("Cargar V. por defecto al DALTALIX")
         Programa.Responde("DALTALIX Equalizer", "8375", "OK")
         Assert.True(Espera(Function() unidad.Comandos("G0@").Count = 1))
+        ' The unit now holds its defaults: connecting again reads them, as the user would.
+        Programa.Pulsa("Desconectar")
+        Programa.Conecta()
     End Sub
 
     <Fact>

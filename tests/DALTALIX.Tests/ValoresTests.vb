@@ -16,13 +16,16 @@ Public Class ValoresTests
                         limitador(2, 1) = -10 : limitador(2, 2) = 8
                         outGains(3) = -7
                     End Sub)
-        Programa.PulsaSinEsperar("Guardar Preset Archivo")
-        Programa.Responde("Selección de Preset", archivo, "Save")
-        Assert.True(Programa.Espera(Function() IO.File.Exists(archivo)))
-        Programa.UI(Sub()
-                        compresor(1, 1) = 0 : limitador(2, 1) = 0 : outGains(3) = 0
-                        main2.autoAssign.Checked = True
-                    End Sub)
+        Try
+            Programa.PulsaSinEsperar("Guardar Preset Archivo")
+            Programa.Responde("Selección de Preset", archivo, "Save")
+            Assert.True(Programa.Espera(Function() IO.File.Exists(archivo)))
+        Finally
+            Programa.UI(Sub()
+                            compresor(1, 1) = 0 : limitador(2, 1) = 0 : outGains(3) = 0
+                            main2.autoAssign.Checked = True
+                        End Sub)
+        End Try
         Programa.PulsaSinEsperar("Cargar Preset Archivo")
         Programa.Responde("Selección de Preset", archivo, "Open")
         Assert.NotNull(Programa.CierraAviso())
