@@ -22,24 +22,11 @@ Public Class LibreriaConectada
     End Sub
 
     Public Shared Function Sincronizado(ByVal equipo As clsDALTALIX, ByVal segundos As Integer) As Boolean
-        Dim limite As Date = Now.AddSeconds(segundos)
         Dim estado As Integer
-        Do
-            equipo.FbDSPActivo(estado)
-            If estado = equipo.OK Then Return True
-            Threading.Thread.Sleep(50)
-        Loop While Now < limite
-        Return False
-    End Function
-
-    ''' <summary>Waits until the condition on the library's values holds.</summary>
-    Public Shared Function Espera(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 5) As Boolean
-        Dim limite As Date = Now.AddSeconds(segundos)
-        Do
-            If condicion() Then Return True
-            Threading.Thread.Sleep(20)
-        Loop While Now < limite
-        Return False
+        Return Programa.Cumple(Function()
+                                   equipo.FbDSPActivo(estado)
+                                   Return estado = equipo.OK
+                               End Function, segundos)
     End Function
 End Class
 
@@ -59,7 +46,7 @@ Public Class LibreriaTests
         Assert.False(otro.FbDSPActivo(estado))
         Assert.Equal(otro.ER_EQUIPO_DESCONECTADO, estado)
         otro.PStart("127.0.0.1", "2000")
-        Assert.True(LibreriaConectada.Espera(Function() otro.FbDSPActivo(estado) AndAlso estado = otro.EQUIPO_SINCRONIZANDOSE, 10))
+        Assert.True(Programa.Cumple(Function() otro.FbDSPActivo(estado) AndAlso estado = otro.EQUIPO_SINCRONIZANDOSE, 10))
         Assert.True(LibreriaConectada.Sincronizado(otro, 60))
         otro.PFinish()
         Assert.False(otro.FbDSPActivo(estado))
@@ -98,7 +85,7 @@ Public Class LibreriaTests
         equipo.PSetGananciaCFE(7, -9, ok)
         equipo.PSetGananciaCFE(7, -9, ok)
         Assert.Equal(equipo.OK, ok)
-        Assert.True(LibreriaConectada.Espera(Function() unidad.Comandos(comando).Count > 0))
+        Assert.True(Programa.Cumple(Function() unidad.Comandos(comando).Count > 0))
         Threading.Thread.Sleep(300)
         Assert.Equal(1, unidad.Comandos(comando).Count)
         Dim ganancia As Integer
@@ -153,13 +140,13 @@ Public Class LibreriaTests
         Dim reproduciendo, existe As Boolean
         Dim pista, pistas, ok As Integer
         equipo.PSetMP3(True, 42, True, ok)
-        Assert.True(LibreriaConectada.Espera(Function() unidad.Comandos("S000421@").Count > 0))
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function() unidad.Comandos("S000421@").Count > 0))
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetMP3(reproduciendo, pista, pistas, ok)
                                                  Return reproduciendo AndAlso pista = 42
                                              End Function))
         equipo.PSetMP3(False, 0, False, ok)
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetMP3(reproduciendo, pista, pistas, ok)
                                                  Return Not reproduciendo
                                              End Function))
@@ -174,7 +161,7 @@ Public Class LibreriaTests
         Dim t1, t2, ok As Integer
         Dim v1, v2, sd, protegida As Boolean
         unidad.Temperatura1 = 47 : unidad.Ventilador1 = True : unidad.Temperatura2 = 52 : unidad.SDProtegida = True
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetTemperatura(t1, v1, t2, v2, ok)
                                                  equipo.PGetSDProtect(protegida, ok)
                                                  Return t1 = 47 AndAlso t2 = 52 AndAlso protegida
@@ -191,13 +178,13 @@ Public Class LibreriaTests
         Dim ok As Integer
         Dim salida, alto, activo As Boolean
         equipo.PSetConfigCierres(5, True, True, ok)
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetConfigCierres(5, salida, alto, ok)
                                                  Return salida AndAlso alto
                                              End Function))
         Assert.Equal(1, unidad.Comandos("P0511@").Count)
         equipo.PSetCierre(5, True, ok)
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetCierre(5, activo, ok)
                                                  Return activo
                                              End Function))
@@ -211,14 +198,14 @@ Public Class LibreriaTests
         Dim amplificador, atenuador As Boolean
         equipo.PSetAmplificador(True, ok)
         equipo.PSetAtenuador24V(True, ok)
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetAmplificador(amplificador, ok)
                                                  equipo.PGetAtenuador24V(atenuador, ok)
                                                  Return amplificador AndAlso atenuador
                                              End Function))
         equipo.PSetAmplificador(False, ok)
         equipo.PSetAtenuador24V(False, ok)
-        Assert.True(LibreriaConectada.Espera(Function()
+        Assert.True(Programa.Cumple(Function()
                                                  equipo.PGetAmplificador(amplificador, ok)
                                                  equipo.PGetAtenuador24V(atenuador, ok)
                                                  Return Not amplificador AndAlso Not atenuador

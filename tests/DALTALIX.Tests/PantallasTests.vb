@@ -144,17 +144,13 @@ Public Class ModuloYEquipoTests
         Return Programa.UI(Function() mdlExpansionForm.Controls.OfType(Of Button)().First(Function(b) b.Text = texto AndAlso b.TabIndex = cierre))
     End Function
 
-    Private Function Espera(ByVal condicion As Func(Of Boolean)) As Boolean
-        Return LibreriaConectada.Espera(condicion)
-    End Function
-
     <Fact>
     Public Sub CierresConfiguracionYEstadoEnVivo()
         Programa.Pulsa("M. Expansión")
         Programa.UI(Sub() Boton("Entrada / Salida", 4).PerformClick())
-        Assert.True(Espera(Function() unidad.CierreSalida(4)))
+        Assert.True(Programa.Cumple(Function() unidad.CierreSalida(4)))
         Programa.UI(Sub() Boton("N. Alto / N. Bajo", 4).PerformClick())
-        Assert.True(Espera(Function() unidad.CierreAlto(4)))
+        Assert.True(Programa.Cumple(Function() unidad.CierreAlto(4)))
         Dim estado As Label = Programa.UI(Function() Programa.Campo(Of Label())(ObjMdlExpansion, "lblStatusCierres")(6))
         unidad.CierreActivo(6) = True
         Assert.True(Programa.Espera(Function() estado.Text = "Activo"))
@@ -169,22 +165,22 @@ Public Class ModuloYEquipoTests
         For Each texto As String In casillas
             Programa.Clic(Casilla(texto))
         Next
-        Assert.True(Espera(Function() unidad.Amplificador AndAlso unidad.Atenuador24V AndAlso unidad.Rs485))
+        Assert.True(Programa.Cumple(Function() unidad.Amplificador AndAlso unidad.Atenuador24V AndAlso unidad.Rs485))
         For Each texto As String In casillas
             Programa.Clic(Casilla(texto))
         Next
-        Assert.True(Espera(Function() Not unidad.Amplificador AndAlso Not unidad.Atenuador24V AndAlso Not unidad.Rs485))
+        Assert.True(Programa.Cumple(Function() Not unidad.Amplificador AndAlso Not unidad.Atenuador24V AndAlso Not unidad.Rs485))
     End Sub
 
     <Fact>
     Public Sub MicrofonosAutomaticosAtenuadoresYParametrosAvanzados()
         Programa.Pulsa("M. Expansión")
         Programa.Clic(Casilla("Control local de micrófonos A1"))
-        Assert.True(Espera(Function() unidad.MicrofonosAutomaticos AndAlso unidad.CierreSalida(2) AndAlso Not unidad.CierreSalida(3)))
+        Assert.True(Programa.Cumple(Function() unidad.MicrofonosAutomaticos AndAlso unidad.CierreSalida(2) AndAlso Not unidad.CierreSalida(3)))
         Programa.Clic(Casilla("Atenuador pulsación micrófono A1"))
-        Assert.True(Espera(Function() unidad.Atenuadores))
+        Assert.True(Programa.Cumple(Function() unidad.Atenuadores))
         Programa.Clic(Casilla("Configuración Microfonos Avan."))
-        Assert.True(Espera(Function() unidad.MicrofonosAvanzados))
+        Assert.True(Programa.Cumple(Function() unidad.MicrofonosAvanzados))
         Programa.UI(Sub() mdlExpansionForm.BeginInvoke(Sub() Boton("Param. Mic. Avan.", 2).PerformClick()))
         Dim ventana As Form = Programa.Dialogo("Parametros de configuración Cierre: 2")
         Assert.NotNull(ventana)
@@ -197,25 +193,23 @@ Public Class ModuloYEquipoTests
                         Programa.Control(Of CheckBox)("Activo", ventana).Checked = True
                         Programa.Control(Of Button)("Aceptar", ventana).PerformClick()
                     End Sub)
-        Assert.True(Espera(Function() unidad.ParamMicAvan(2).StartsWith("1,3,1,0,5,7,255,9,255")))
+        Assert.True(Programa.Cumple(Function() unidad.ParamMicAvan(2).StartsWith("1,3,1,0,5,7,255,9,255")))
         Programa.Clic(Casilla("Configuración Microfonos Avan."))
         Programa.Clic(Casilla("Atenuador pulsación micrófono A1"))
         Programa.Clic(Casilla("Control local de micrófonos A1"))
-        Assert.True(Espera(Function() Not unidad.MicrofonosAutomaticos AndAlso Not unidad.Atenuadores AndAlso Not unidad.MicrofonosAvanzados))
+        Assert.True(Programa.Cumple(Function() Not unidad.MicrofonosAutomaticos AndAlso Not unidad.Atenuadores AndAlso Not unidad.MicrofonosAvanzados))
     End Sub
 
     <Fact>
     Public Sub GrabarPresetYValoresPorDefectoConContrasena()
         Programa.Pulsa("Grabar Preset DALTALIX")
-        Assert.True(Espera(Function() unidad.Comandos("G1@").Count > 0))
-        Programa.PulsaSinEsperar("Cargar V. por defecto al DALTALIX")
-        Programa.Responde("DALTALIX Equalizer", "1234", "OK")
+        Assert.True(Programa.Cumple(Function() unidad.Comandos("G1@").Count > 0))
+        Programa.ConContrasena("Cargar V. por defecto al DALTALIX", "1234")
         Assert.Equal("DALTALIX Equalizer", Programa.CierraAviso())
         Threading.Thread.Sleep(300)
         Assert.Empty(unidad.Comandos("G0@"))
-        Programa.PulsaSinEsperar("Cargar V. por defecto al DALTALIX")
-        Programa.Responde("DALTALIX Equalizer", "8375", "OK")
-        Assert.True(Espera(Function() unidad.Comandos("G0@").Count = 1))
+        Programa.ConContrasena("Cargar V. por defecto al DALTALIX", "8375")
+        Assert.True(Programa.Cumple(Function() unidad.Comandos("G0@").Count = 1))
         ' The unit now holds its defaults: connecting again reads them, as the user would.
         Programa.Pulsa("Desconectar")
         Programa.Conecta()
@@ -223,14 +217,12 @@ Public Class ModuloYEquipoTests
 
     <Fact>
     Public Sub ReseteaConContrasenaVuelveADesconectado()
-        Programa.PulsaSinEsperar("Resetea DALTALIX")
-        Programa.Responde("DALTALIX Equalizer", "0000", "OK")
+        Programa.ConContrasena("Resetea DALTALIX", "0000")
         Assert.Equal("DALTALIX Equalizer", Programa.CierraAviso())
         Threading.Thread.Sleep(300)
         Assert.Empty(unidad.Comandos("R@"))
-        Programa.PulsaSinEsperar("Resetea DALTALIX")
-        Programa.Responde("DALTALIX Equalizer", "8375", "OK")
-        Assert.True(Espera(Function() unidad.Comandos("R@").Count = 1))
+        Programa.ConContrasena("Resetea DALTALIX", "8375")
+        Assert.True(Programa.Cumple(Function() unidad.Comandos("R@").Count = 1))
         Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado"))
     End Sub
 End Class

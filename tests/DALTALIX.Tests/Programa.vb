@@ -48,14 +48,19 @@ Public NotInheritable Class Programa
         main2.Invoke(accion)
     End Sub
 
-    ''' <summary>Polls the condition on the UI thread until it holds or the time runs out.</summary>
-    Public Shared Function Espera(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 10) As Boolean
+    ''' <summary>Polls the condition on the test thread until it holds or the time runs out.</summary>
+    Public Shared Function Cumple(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 5) As Boolean
         Dim limite As Date = Now.AddSeconds(segundos)
         Do
-            If UI(condicion) Then Return True
-            Thread.Sleep(50)
+            If condicion() Then Return True
+            Thread.Sleep(20)
         Loop While Now < limite
         Return False
+    End Function
+
+    ''' <summary>Polls the condition on the UI thread until it holds or the time runs out.</summary>
+    Public Shared Function Espera(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 10) As Boolean
+        Return Cumple(Function() UI(condicion), segundos)
     End Function
 
     Public Shared Function Estado() As String
@@ -85,6 +90,12 @@ Public NotInheritable Class Programa
     ''' <summary>Clicks a button whose handler opens a modal dialog, without waiting for it.</summary>
     Public Shared Sub PulsaSinEsperar(ByVal texto As String)
         UI(Sub() main2.BeginInvoke(Sub() Control(Of Button)(texto).PerformClick()))
+    End Sub
+
+    ''' <summary>Presses a button that asks for the password and answers it.</summary>
+    Public Shared Sub ConContrasena(ByVal texto As String, ByVal contrasena As String)
+        PulsaSinEsperar(texto)
+        Responde("DALTALIX Equalizer", contrasena, "OK")
     End Sub
 
     ''' <summary>Types the text into the dialog's entry box and presses its button.</summary>
@@ -147,12 +158,7 @@ Public NotInheritable Class Programa
 
     ''' <summary>Waits until the stand-in's register holds the value.</summary>
     Public Shared Function Llega(ByVal oid As String, ByVal valor As Integer) As Boolean
-        Dim limite As Date = Now.AddSeconds(5)
-        Do
-            If Registro(oid) = valor Then Return True
-            Thread.Sleep(20)
-        Loop While Now < limite
-        Return False
+        Return Cumple(Function() Registro(oid) = valor)
     End Function
 
     Public Shared Sub Pulsa(ByVal texto As String, Optional ByVal raiz As Control = Nothing)
