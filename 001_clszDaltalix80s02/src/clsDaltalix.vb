@@ -1474,7 +1474,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         Dim DatosSet As tParametros
         If EstadoEquipo Then
-            If Ent_Sal < V_Min And Ent_Sal > V_Max Then
+            If Ent_Sal < V_Min Or Ent_Sal > V_Max Then
                 EjecutaProcedimientoGet = False
             Else
                 EjecutaProcedimientoGet = True
@@ -1557,7 +1557,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         Dim Result As Integer
         Dim DatosSet As tParametros
         If EstadoEquipo Then
-            If Valor_Dato1 < V_Min1 And Valor_Dato1 > V_Max1 And Valor_Dato2 < V_Min2 And Valor_Dato2 > V_Max2 Then
+            If Valor_Dato1 < V_Min1 Or Valor_Dato1 > V_Max1 Or Valor_Dato2 < V_Min2 Or Valor_Dato2 > V_Max2 Then
                 EjecutaProcedimientoSet = False
             Else
                 EjecutaProcedimientoSet = True

@@ -94,6 +94,22 @@ Public Class LibreriaTests
     End Sub
 
     <Fact>
+    Public Sub FueraDeRangoDevuelveErrorDeParametrosYNoEnvia()
+        Dim valor, ok As Integer
+        Dim ganancia1 As String = "F" & OID_GananciaE(1) & "|"
+        Dim antes As Integer = unidad.Comandos(ganancia1).Count
+        equipo.PGetCompresorThreshold(9, valor, ok)
+        Assert.Equal(equipo.ER_PARAMETROS, ok)
+        equipo.PSetGananciaCFE(9, -6, ok)
+        Assert.Equal(equipo.ER_PARAMETROS, ok)
+        equipo.PSetGananciaCFE(1, 50, ok)
+        Assert.Equal(equipo.ER_PARAMETROS, ok)
+        Threading.Thread.Sleep(500)
+        Assert.Empty(unidad.Comandos("F|"))
+        Assert.Equal(antes, unidad.Comandos(ganancia1).Count)
+    End Sub
+
+    <Fact>
     Public Sub CompresorYLimitadorDevuelvenElValorDelEquipo()
         Dim valor, ok As Integer
         equipo.PGetCompresorThreshold(3, valor, ok)
