@@ -204,12 +204,7 @@ Public Class ModuloYEquipoTests
     Public Sub GrabarPresetYValoresPorDefectoConContrasena()
         Programa.Pulsa("Grabar Preset DALTALIX")
         Assert.True(Programa.Cumple(Function() unidad.Comandos("G1@").Count > 0))
-        Programa.ConContrasena("Cargar V. por defecto al DALTALIX", "1234")
-        Assert.Equal("DALTALIX Equalizer", Programa.CierraAviso())
-        Threading.Thread.Sleep(300)
-        Assert.Empty(unidad.Comandos("G0@"))
-        Programa.ConContrasena("Cargar V. por defecto al DALTALIX", "8375")
-        Assert.True(Programa.Cumple(Function() unidad.Comandos("G0@").Count = 1))
+        SoloConContrasena("Cargar V. por defecto al DALTALIX", "1234", "G0@")
         ' The unit now holds its defaults: connecting again reads them, as the user would.
         Programa.Pulsa("Desconectar")
         Programa.Conecta()
@@ -217,12 +212,17 @@ Public Class ModuloYEquipoTests
 
     <Fact>
     Public Sub ReseteaConContrasenaVuelveADesconectado()
-        Programa.ConContrasena("Resetea DALTALIX", "0000")
+        SoloConContrasena("Resetea DALTALIX", "0000", "R@")
+        Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado"))
+    End Sub
+
+    ''' <summary>A wrong password is refused with a notice and sends nothing; the right one sends the command once.</summary>
+    Private Sub SoloConContrasena(ByVal boton As String, ByVal mala As String, ByVal comando As String)
+        Programa.ConContrasena(boton, mala)
         Assert.Equal("DALTALIX Equalizer", Programa.CierraAviso())
         Threading.Thread.Sleep(300)
-        Assert.Empty(unidad.Comandos("R@"))
-        Programa.ConContrasena("Resetea DALTALIX", "8375")
-        Assert.True(Programa.Cumple(Function() unidad.Comandos("R@").Count = 1))
-        Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado"))
+        Assert.Empty(unidad.Comandos(comando))
+        Programa.ConContrasena(boton, "8375")
+        Assert.True(Programa.Cumple(Function() unidad.Comandos(comando).Count = 1))
     End Sub
 End Class
