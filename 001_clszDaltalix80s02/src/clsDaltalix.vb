@@ -518,7 +518,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         Dim Resultado As Integer
         Dato = 0
-        Resultado = CInt(EjecutaProcedimientoGet(P_GETBUNDLESALIDA, Bundle, MIN_TX_BUNDLE, MAX_RX_BUNDLE, Dato))
+        Resultado = CInt(EjecutaProcedimientoGet(P_GETBUNDLESALIDA, Bundle, MIN_TX_BUNDLE, MAX_TX_BUNDLE, Dato))
         Ok = DiTipoDeError(Resultado)
     End Sub
 
@@ -1501,14 +1501,14 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
     End Function
 
     ''' <summary>
-    ''' This overload serves the getters. RX and TX calls alike are checked against bundles 1 to 8
-    ''' and channels 1 to 8.
+    ''' This overload serves the getters. Bundles are checked against 1 to 8 for RX and 1 to 4 for
+    ''' TX, channels against 1 to 8.
     ''' </summary>
     Private Function EjecutaProcedimientoSetSubCanal(ByVal Procedimiento As Integer, ByVal Bundle As Integer, ByVal Canal As Integer, ByRef ResultadoDato As Integer) As Boolean
         On Error Resume Next
         Dim DatosSet As tParametros
         If EstadoEquipo Then
-            If Bundle >= MIN_RX_BUNDLE And Bundle <= MAX_RX_BUNDLE And _
+            If Bundle >= MIN_RX_BUNDLE And Bundle <= If(Procedimiento = P_GETTXSUBMAP, MAX_TX_BUNDLE, MAX_RX_BUNDLE) And _
                Canal >= 1 And Canal <= NUM_CANALES_BUNDLE Then
                 EjecutaProcedimientoSetSubCanal = True
                 DatosSet.Parametros = Bundle
@@ -1532,7 +1532,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         Dim Result As Integer
         Dim DatosSet As tParametros
         If EstadoEquipo Then
-            If Bundle >= MIN_RX_BUNDLE And Bundle <= MAX_RX_BUNDLE And _
+            If Bundle >= MIN_RX_BUNDLE And Bundle <= If(Procedimiento = P_SETTXSUBMAP, MAX_TX_BUNDLE, MAX_RX_BUNDLE) And _
                Canal >= 1 And Canal <= NUM_CANALES_BUNDLE Then
                 If V_canal >= V_Min And V_canal <= V_Max Then
                     EjecutaProcedimientoSetSubCanal = True

@@ -41,7 +41,7 @@ Public Class activeButton
         End If
         butt.SetBounds(x_Pos, y_Pos, width, height)
         butt.Parent = par
-        butt.Show()
+        butt.Visible = visible
     End Sub
 
     Public Sub EnableActiveButton(ByVal Enable As Boolean)

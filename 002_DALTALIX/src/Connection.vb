@@ -191,6 +191,11 @@ Module Connection
         Dim ContBus As Integer
         Dim DestEntrada As Integer
         Dim ContSub As Integer
+        Dim estado As Integer
+
+        ' The values come from the unit's copy only while it is connected and synchronised; any
+        ' other time every read fails and would leave 0 in its slot.
+        If Not a.FbDSPActivo(estado) Or estado <> a.OK Then Exit Sub
 
         For i As Integer = 1 To 8           ' 8 canales de entrada
             a.PGetGananciaCFE(i, ok, inGains(i))            ' ganancia entrada
@@ -424,7 +429,9 @@ Module Connection
         ' Runs once, after every slot and microphone above has been updated.
         ObjMdlExpansion.updateConfigMdlExp()
 
-        ' Panels are refreshed last, so they show the complete read.
+        ' Panels are refreshed last, so they show the complete read; a unit lost during the read
+        ' leaves a partial one, which is not shown.
+        If Not a.FbDSPActivo(estado) Or estado <> a.OK Then Exit Sub
         updatePanels()
     End Sub
 

@@ -78,6 +78,7 @@ Dim outController As NewController
     ' The valid range is 1 to 16, matching the fixed array bounds.
     If num > 16 Or num <= 0 Then
       Dim ex As New ArgumentException("Number of controllers must be between 1 and 16")
+      On Error GoTo 0
       Throw ex
     ElseIf num < 16 Then
       For i As Integer = num + 1 To 16

@@ -60,6 +60,8 @@ Public Class linController
     Public Sub setValue(ByVal v As Double)
         If (v > vmax Or v < vmin) Then
             Dim ex As New ArgumentException("Value must be between " & vmin & " and " & vmax)
+            ' The rejected value is not kept in the box, which goes back to the current value.
+            valText.Text = CStr(val)
         Else
             ' In-range values snap to the nearest step. For example 1.0 dB gives CInt(3.33) = 3,
             ' which is 0.9 dB.
@@ -123,10 +125,10 @@ Public Class linController
         valText.SelectionLength = 0
     End Sub
     Private Sub textLostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles valText.LostFocus
-        If valText.Text = "" Then
+        If Not IsNumeric(valText.Text) Then
             valText.Text = "0"
         End If
-        ' An empty box commits 0 dB.
+        ' An empty box, or one holding no number such as a lone minus, commits 0 dB.
         Me.setValue(CDbl(valText.Text))
     End Sub
     ''' <summary>
@@ -135,7 +137,7 @@ Public Class linController
     Private Sub textPressEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles valText.KeyDown
         ' handles the pressing of the enter key on the respective textbox
         If e.KeyCode = Keys.Enter Then
-            If valText.Text = "" Then
+            If Not IsNumeric(valText.Text) Then
                 valText.Text = "0"
             End If
             Me.setValue(CDbl(valText.Text))
@@ -192,7 +194,10 @@ Public Class logController
         slider.Parent = par
         slider.TickStyle = Windows.Forms.TickStyle.Both
         slider.Cursor = Cursors.Hand
-        ' Int rounds down here, while setValue rounds to the nearest step.
+        ' Int rounds down here, while setValue rounds to the nearest step. The initial value is
+        ' clamped to the bounds first, as setValue does, so 0 starts at vmin.
+        If (val > vmax) Then val = vmax
+        If (val < vmin) Then val = vmin
         slider.Value = CInt(Int(min + (max - min) * (ln(val) - lnvmin) / (lnvmax - lnvmin)))
         slider.Show()
     End Sub

@@ -398,13 +398,14 @@ Public Class NewController
 
             ' Ticks start on the row where the value is zero and step tickFreq units at a time,
             ' first downward then upward, so one tick always falls on zero. One step is tickFreq /
-            ' (max - min) * skHeight pixels.
+            ' (max - min) of the knob travel, lowPoint - highPoint, so each tick sits on its value's
+            ' row even when the long bar overhangs the travel.
             pointer = CInt(highPoint + (lowPoint - highPoint) * max / (max - min))
             Do While pointer < skTop + skHeight
                 point = pointer
                 gr.DrawLine(pen, Margin.Left, point, Margin.Left + delta, point)
                 gr.DrawLine(pen, Margin.Left + actualWidth - delta, point, Margin.Left + actualWidth, point)
-                pointer = pointer + tickFreq / (max - min) * skHeight
+                pointer = pointer + tickFreq / (max - min) * (lowPoint - highPoint)
             Loop
 
             ' With a short bar, an end tick is added when the last step overshot the bar end by
@@ -419,7 +420,7 @@ Public Class NewController
                 point = pointer
                 gr.DrawLine(pen, Margin.Left, point, Margin.Left + delta, point)
                 gr.DrawLine(pen, Margin.Left + actualWidth - delta, point, Margin.Left + actualWidth, point)
-                pointer = pointer - tickFreq / (max - min) * skHeight
+                pointer = pointer - tickFreq / (max - min) * (lowPoint - highPoint)
             Loop
 
             If (skTop - pointer < 0.75 * tickFreq * skHeight / (max - min)) And Not longSkel Then
@@ -500,7 +501,10 @@ Public Class NewController
         End If
 
 
+        ' The previous knob image is released before the new one takes its place.
+        If scroller.Image IsNot Nothing Then scroller.Image.Dispose()
         scroller.Image = bm
+        grafx.Dispose()
         scroller.BringToFront()
 
         ' draw the big rectangle
@@ -539,7 +543,8 @@ Public Class NewController
             If lab = False Then
                 valText.SetBounds(Margin.Left + Left, Top + Height - 25, actualWidth, 20)
             Else
-                valText.SetBounds(Margin.Left + Left, Top + Height - 25 + 20 + 5, actualWidth, 20)
+                ' The label sits at the top, so the box below stays at the bottom.
+                valText.SetBounds(Margin.Left + Left, Top + Height - 25, actualWidth, 20)
             End If
 
             valText.BringToFront()
@@ -565,6 +570,8 @@ Public Class NewController
             titleLab.Visible = False
         End If
 
+        pen.Dispose()
+        brush1.Dispose()
     End Sub
 
     '//////////////////
@@ -719,6 +726,7 @@ Public Class NewController
         Visible = True
         scroller.Visible = True
         valText.Visible = True
+        titleLab.Visible = lab
     End Sub
 
     Public Sub Hide()
@@ -726,11 +734,14 @@ Public Class NewController
         Visible = False
         scroller.Visible = False
         valText.Visible = False
+        titleLab.Visible = False
     End Sub
     '/////// event handlers
 
     ' .....in order to prevent the user to write other things than integer, a handler 'valText_LostFocus' had been defined for the event 'LostFocus': if the LostFocus() event is triggered, then the 'valText_LostFocus' is called: it compares the typed input with the stored value... if they differ, it displays the stored value again
     Private Sub valText_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles valText.LostFocus
+        ' Text that is no number (an empty box, "abc") leaves input at 0 and is replaced below.
+        On Error Resume Next
         Dim input As Integer = 0
         Dim input_string As String = ""
 
@@ -739,7 +750,7 @@ Public Class NewController
         input_string = input_string.Replace("d", "")
         input_string = input_string.Replace("B", "")
         input = CInt(input_string)
-        If input <> val Then
+        If input <> val Or Not IsNumeric(input_string) Then
 
             ' An entry that does not equal the stored value is replaced by the stored value with
             ' its unit.

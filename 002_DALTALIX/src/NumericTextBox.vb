@@ -188,11 +188,9 @@ Public Class NumericTextBox
                 End If
 
             Else
+                ' Kept digits raise nothing: the value field only changes, and ValueChanged is raised,
+                ' on Enter or focus loss.
                 index = index + 1
-                ' This is raised once for each kept digit or leading minus during the scan. The
-                ' value field only changes on Enter, focus loss or setValue, so getValue still
-                ' returns the last committed number.
-                RaiseEvent ValueChanged(Me)
             End If
 
         Loop
@@ -222,6 +220,8 @@ Public Class NumericTextBox
             If myValue = "" Or myValue = "-" Then
                 myValue = "0"
             End If
+            ' Any other text that is no number, such as "-,", keeps the stored value.
+            If Not IsNumeric(myValue) Then myValue = CStr(Me.value)
             ' A new value is stored and announced with the text left as typed. An unchanged value
             ' instead rewrites the text in standard form, so "03dB" with value 3 becomes "3dB".
             If Me.value <> CType(myValue, Double) Then
@@ -257,6 +257,7 @@ Public Class NumericTextBox
         If myValue = "" Or myValue = "-" Then
             myValue = "0"
         End If
+        If Not IsNumeric(myValue) Then myValue = CStr(Me.value)
         If Me.value <> CType(myValue, Double) Then
             Me.value = CType(myValue, Double)
             RaiseEvent ValueChanged(Me)
@@ -284,8 +285,7 @@ Public Class NumericTextBox
 
         Me.value = val
         If Me.writeUnits Then
-            ' The TextChanged handler stays attached here, so the new text is filtered again and
-            ' the scan may raise ValueChanged.
+            ' The TextChanged handler stays attached here, so the new text is filtered again.
             MyBase.Text = CType(Me.value, String) & "dB"
         Else
             MyBase.Text = CType(Me.value, String)

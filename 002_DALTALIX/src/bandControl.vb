@@ -51,7 +51,11 @@ Public Class bandControl
         freq = _initFreq
         bndw = _initBndw
 
+        ' The setters act only while the band is enabled, so the flag is held on while the
+        ' controls take the initial values; the controls themselves start disabled.
+        EnableBandControl = True
         createControls()
+        EnableBandControl = False
 
     End Sub
 

@@ -59,6 +59,7 @@ Public Class bdlControl
         titleLabel = New Label
         titleLabel.SetBounds(x_Pos + 5, y_Pos + 5, 130, 40)
         titleLabel.Text = "Control Bundles"
+        titleLabel.Parent = DirectCast(par, Control)
         'Canal Labels
         For iCnl = 1 To 8
             lblSubMapCnl(iCnl) = New Label

@@ -17,6 +17,7 @@ Public Class bundlesControl
 
         num = _numBundles
         If num > 8 Or num <= 0 Then
+            On Error GoTo 0
             Throw New ArgumentException("Number of bundles must be between 1 and 8")
         ElseIf num < 8 Then
             ' Slots past num are left empty, and every loop stops at num so it never touches them.

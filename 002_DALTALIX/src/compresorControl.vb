@@ -61,6 +61,12 @@ Public Class compresorControl
         createControls()
         createLabels()
         createBox()
+        ' The boxes start at their Minimum; the setters put the initial values in them.
+        setThreshold(thres)
+        setRatio(ratio)
+        setAttack(attack)
+        setRelease(release)
+        setSoftKnee(softKnee)
 
 
     End Sub
@@ -414,8 +420,11 @@ Public Class compresorControl
 
         On Error Resume Next
 
-        ' The field must be written before the box. The box's ValueChanged handler then sees no
-        ' difference and does not report the change back to the host.
+        ' Clamped to the box's -100..23, like the setters below. The field must be written before
+        ' the box. The box's ValueChanged handler then sees no difference and does not report the
+        ' change back to the host.
+        If val < -100 Then val = -100
+        If val > 23 Then val = 23
         thres = val
         thresControl.Value = thres
 
@@ -460,6 +469,9 @@ Public Class compresorControl
 
         On Error Resume Next
 
+        ' Same clamp as the soft knee box range, 0..24 dB.
+        If val < 0 Then val = 0
+        If val > 24 Then val = 24
         softKnee = val
         softKneeControl.Value = softKnee
 

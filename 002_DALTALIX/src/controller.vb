@@ -64,10 +64,10 @@ Public MustInherit Class controller
     Public Sub drawBox(ByVal draw As Boolean)
         On Error Resume Next
         If draw Then
-            createBox()
+            ' One box per controller: a later call reuses the one already on the parent.
+            If box.Parent Is Nothing Then createBox()
             If visible Then
-                ' Each call creates a new box, and its visibility follows the current show/hide
-                ' state.
+                ' The box's visibility follows the current show/hide state.
                 box.Visible = True
             Else
                 box.Visible = False
@@ -111,7 +111,7 @@ Public MustInherit Class controller
         On Error Resume Next
         valText.SetBounds(slWidth / 2 - 30, y_Pos, Math.Min(slWidth - 4, 50), 20)
         If slWidth > 50 Then
-            valText.SetBounds(slWidth / 2 - 25, y_Pos, 50, 20)
+            valText.SetBounds(x_Pos + slWidth / 2 - 25, y_Pos, 50, 20)
         Else
             valText.SetBounds(x_Pos + 2, y_Pos, slWidth + 6, 20)
 
@@ -171,6 +171,7 @@ Public MustInherit Class controller
         valText.Visible = True
         slider.Visible = True
         box.Visible = True
+        lab.Visible = True
         visible = True
     End Sub
 
@@ -182,6 +183,7 @@ Public MustInherit Class controller
         valText.Visible = False
         slider.Visible = False
         box.Visible = False
+        lab.Visible = False
         visible = False
     End Sub
 

@@ -87,6 +87,9 @@ Public Class delayControl
         visible = True
         bypass.show()
         delay.Visible = True
+        box.Visible = True
+        titleLabel.Visible = True
+        unitsLabel.Visible = True
     End Sub
 
     Public Sub hide()
@@ -94,6 +97,9 @@ Public Class delayControl
         visible = False
         bypass.hide()
         delay.Visible = False
+        box.Visible = False
+        titleLabel.Visible = False
+        unitsLabel.Visible = False
     End Sub
 
     Public Function getDelay() As Double

@@ -273,9 +273,10 @@ Public Class dropMenu
         ele.name = name
         ele.enabled = enabled
         num = num + 1
-        ' Keyed by the running count. Item(i) lookups elsewhere use the integer position, not this
-        ' key.
-        elements.Add(ele, CStr(num))
+        ' Keyed by a count that never goes back, so a key freed by remove is not met again. Item(i)
+        ' lookups elsewhere use the integer position, not this key.
+        counter = counter + 1
+        elements.Add(ele, CStr(counter))
         labs(num) = New System.Windows.Forms.Label
         If enabled Then
             labs(num).SetBounds(Me.Left, Me.Top + totalSize, Me.Width, activeSize)
@@ -303,6 +304,15 @@ Public Class dropMenu
     Public Sub remove(ByVal index As Integer)
         On Error Resume Next
         elements.Remove(index)
+        ' The option's label goes too, and the later labels move down one slot, so labs and the
+        ' TabIndex of each label keep matching the element positions.
+        labs(index).Dispose()
+        For i As Integer = index To num - 1
+            labs(i) = labs(i + 1)
+            labs(i).TabIndex = i
+        Next
+        labs(num) = Nothing
+        num = num - 1
     End Sub
     Private Sub updateFonts()
         On Error Resume Next
@@ -363,7 +373,9 @@ Public Class dropMenu
         Dim graphicsPen As New System.Drawing.Pen(System.Drawing.Color.Black)
         Dim seltextBrush As System.Drawing.Brush = System.Drawing.Brushes.Black
         Dim textBrush As System.Drawing.Brush = System.Drawing.Brushes.White
-        titleLab = New System.Windows.Forms.Label
+        ' The two header labels are made with the control and placed on the parent at the first
+        ' paint; later paints only move and restyle them.
+        Dim primeraVez As Boolean = titleLab.Parent Is Nothing
         ' The header is split into a title in the top half and the current choice in the bottom
         ' half. With headSize 50 and BorderWidth 2, the title is at Top+2 with height 23, and the
         ' head is at Top+25 with height 23. CInt rounds halves to even, so headSize 51 puts the
@@ -383,11 +395,12 @@ Public Class dropMenu
         titleLab.BringToFront()
         titleLab.Font = titFont
         titleLab.BorderStyle = BorderStyle.None
-        AddHandler titleLab.MouseLeave, AddressOf dropMenu_MouseLeave
-        AddHandler titleLab.MouseEnter, AddressOf dropMenu_MouseEnter
-        AddHandler titleLab.Click, AddressOf dropMenu_Click
-        AddHandler titleLab.MouseMove, AddressOf titleLabel_MouseMove
-        headLab = New System.Windows.Forms.Label
+        If primeraVez Then
+            AddHandler titleLab.MouseLeave, AddressOf dropMenu_MouseLeave
+            AddHandler titleLab.MouseEnter, AddressOf dropMenu_MouseEnter
+            AddHandler titleLab.Click, AddressOf dropMenu_Click
+            AddHandler titleLab.MouseMove, AddressOf titleLabel_MouseMove
+        End If
         headLab.SetBounds(Me.Left + BorderWidth, Me.Top + CInt(headSize / 2), Me.Width - 2 * BorderWidth, headSize - CInt(headSize / 2) - BorderWidth)
         headLab.BackColor = Color.Black
         headLab.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -402,11 +415,13 @@ Public Class dropMenu
         headLab.BorderStyle = BorderStyle.None
         updateHead()
         HeadFont = hdFont
-        AddHandler headLab.MouseLeave, AddressOf dropMenu_MouseLeave
-        AddHandler headLab.MouseEnter, AddressOf dropMenu_MouseEnter
-        AddHandler headLab.Click, AddressOf dropMenu_Click
-        AddHandler headLab.MouseMove, AddressOf headLabel_MouseMove
-        AddHandler backGround.MouseLeave, AddressOf dropMenu_MouseLeave
+        If primeraVez Then
+            AddHandler headLab.MouseLeave, AddressOf dropMenu_MouseLeave
+            AddHandler headLab.MouseEnter, AddressOf dropMenu_MouseEnter
+            AddHandler headLab.Click, AddressOf dropMenu_Click
+            AddHandler headLab.MouseMove, AddressOf headLabel_MouseMove
+            AddHandler backGround.MouseLeave, AddressOf dropMenu_MouseLeave
+        End If
         ' The PictureBox covers the whole header in boxColor and is brought to front before the
         ' two labels. Because the labels are inset, it shows only as a BorderWidth frame around
         ' them. Reversing this order would hide the labels.
@@ -416,6 +431,7 @@ Public Class dropMenu
         backGround.BringToFront()
         titleLab.BringToFront()
         headLab.BringToFront()
+        graphicsPen.Dispose()
     End Sub
     ''' <summary>
     ''' Also wired to the title and head labels' Click in OnPaint, so clicking anywhere on the

@@ -625,6 +625,7 @@ Public Class eqControl
         On Error Resume Next
         If a <= 0 Then
             Dim e As New ArgumentException("Logarithm of negative or zero number")
+            On Error GoTo 0
             Throw e
             Exit Function
         Else

@@ -37,9 +37,7 @@ Public Class eqDrawing
 		picWidth = _picWidth
 		picHeight = _picHeight
 		lineColor = _lineColor
-
-		lineColor = Color.Green
-		'color de la curva del grafico - ASIGNACION POR DEFECTO
+		'color de la curva del grafico, el que pasa quien crea el grafico
 		lineColorBand = Color.Cyan
 		'color de dibujo de la banda del ecualizador
 		backGroundColor = Color.Black
@@ -161,6 +159,8 @@ Public Class eqDrawing
 			gr.DrawLine(Pen, xs(i - 1), ys(i - 1), xs(i), ys(i))
 		Next
 		picBox.Image = picture
+		Pen.Dispose()
+		If PenBand IsNot Nothing Then PenBand.Dispose()
 	End Sub
 
 	Private Sub drawBackground()
@@ -255,6 +255,7 @@ Public Class eqDrawing
 			gr.DrawLine(Pen, coord(1), coord(2), coord(3), coord(4))
 			
 			picBox.Image = picture
+			Pen.Dispose()
 
 
 	End Sub
@@ -380,6 +381,7 @@ Public Class eqDrawing
 			' below.
 			If (a <= 0) Then
 				Dim Ex As New ArgumentException("Logarithm of negative or zero number")
+				On Error GoTo 0
 				Throw Ex
 			End If
 			Return Math.Log(a)

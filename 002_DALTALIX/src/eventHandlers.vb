@@ -642,13 +642,13 @@ Module eventHandlers
             mixerOuts(mixer, param) = mixerControls(mixer).getOutController.Value
             If main2.autoAssign.Checked = True Then
                 ' While the output is muted, gain changes are stored only. Unmuting resends all 16
-                ' products.
+                ' products. A muted input, or one left out by a solo, stays at 0.
                 If mixerOuts(mixer, 2) Then
                 Else
                     For i As Integer = 1 To 16
                         tempHMI = OID_Mixer_Gain(mixer, i)
 
-                        a.PSetDatoDSP(tempHMI, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1), ok)
+                        a.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
                     Next
 
 
@@ -672,8 +672,8 @@ Module eventHandlers
                     tempHMI = OID_Mixer_Gain(mixer, i)
 
 
-                    ' Unmuting resends the plain product and does not apply input mute or solo.
-                    a.PSetDatoDSP(tempHMI, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1), ok)
+                    ' Unmuting resends the product, keeping muted and non-soloed inputs at 0.
+                    a.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
                 Next
 
 

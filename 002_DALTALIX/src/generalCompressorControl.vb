@@ -97,10 +97,10 @@ Public Class generalCompressorControl
     ''' </summary>
     Public Sub selectCompresor(ByVal i As Integer)
         Dim err As New ArgumentException("Index out of bounds")
-        compresorControls(selection).hide()
         If i <= 0 Or i > num Then
             Throw err
         End If
+        compresorControls(selection).hide()
         selection = i
         compresorControls(selection).show()
     End Sub

@@ -96,10 +96,10 @@ Public Class generalLimitadorControl
     ''' </summary>
     Public Sub selectLimitador(ByVal i As Integer)
         Dim err As New ArgumentException("Index out of bounds")
-        limitadorControls(selection).hide()
         If i <= 0 Or i > num Then
             Throw err
         End If
+        limitadorControls(selection).hide()
         selection = i
         limitadorControls(selection).show()
     End Sub

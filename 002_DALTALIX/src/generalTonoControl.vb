@@ -47,6 +47,7 @@ Public Class generalTonoControl
         index = _index
         If num > 16 Or num <= 0 Then
             Dim err As New ArgumentException("Number of tono Controllers must be between 1 and 16")
+            On Error GoTo 0
             Throw err
         ElseIf num < 16 Then
             For i As Integer = num + 1 To 16
@@ -117,9 +118,9 @@ Public Class generalTonoControl
         On Error Resume Next
         masterControl = New NewController
         masterControl.Parent = par
-        ' Placed 8.5 columns to the right. With the defaults, 40 * 8.5 = 340, giving x_Pos + 340,
-        ' past the eighth channel column at x_Pos + 280.
-        masterControl.SetBounds(x_Pos + (slWidth + distance) * 8.5,
+        ' Placed half a column past the last channel. With the defaults and 8 channels, 40 * 8.5 =
+        ' 340, giving x_Pos + 340, past the eighth channel column at x_Pos + 280.
+        masterControl.SetBounds(x_Pos + (slWidth + distance) * (num + 0.5),
                                 y_Pos + 70, 65, 250)
         masterControl.MaxValue = 20
         masterControl.MinValue = -100
@@ -141,7 +142,7 @@ Public Class generalTonoControl
 
         ' The mute button sits at the master slider's x, 20 pixels high at y_Pos + 40, and the
         ' slider starts below it at y_Pos + 70.
-        masterMute = New activeButton(1, x_Pos + (slWidth + distance) * 8.5, y_Pos + 40,
+        masterMute = New activeButton(1, x_Pos + (slWidth + distance) * (num + 0.5), y_Pos + 40,
                                       par, 65, 20, False, True)
         masterMute.setName("M")
 

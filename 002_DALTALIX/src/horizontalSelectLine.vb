@@ -42,6 +42,7 @@ Public Class horizontalSelectLine
 
         If (num <= 0) Or (num > 64) Then
             Dim ex As New ArgumentException("Number of buttons must be between 1 and 64")
+            On Error GoTo 0
             Throw ex
             Exit Sub
         ElseIf (num < 64) Then
@@ -54,6 +55,7 @@ Public Class horizontalSelectLine
         ' Selection 0 passes this check, so button 0 can be the selected one.
         If selection < 0 Or selection > num Then
             Dim ex As New ArgumentException("Selection must be non-negative and not greater than number of buttons")
+            On Error GoTo 0
             Throw ex
             Exit Sub
         End If
@@ -71,6 +73,8 @@ Public Class horizontalSelectLine
         font2 = New Font("Times New Roman", 10, FontStyle.Bold, GraphicsUnit.Point)
 
         createButtons()
+        ' The signal light that signalOn, signalOff and EnableHorizontalSelectLine use.
+        createSign()
 
     End Sub
 

@@ -50,7 +50,7 @@ Public Class invertRoutingMatrix
         numButtonsPerLine = _numButtonsPerLine
 
         ' Allowed range is 1 to 16 lines.
-        If numLines <= 0 Or numLines > 16 Then Throw New ArgumentException("Number of lines must be between 1 and 16") : Exit Sub
+        If numLines <= 0 Or numLines > 16 Then On Error GoTo 0 : Throw New ArgumentException("Number of lines must be between 1 and 16") : Exit Sub
         If numLines < 16 Then
             For i As Integer = numLines + 1 To 16
                 lines(i) = Nothing
@@ -59,7 +59,7 @@ Public Class invertRoutingMatrix
         End If
 
         ' Allowed range is 1 to 64 buttons per line.
-        If numButtonsPerLine <= 0 Or numButtonsPerLine > 64 Then Throw New ArgumentException("Number of buttons must be between 1 and 64") : Exit Sub
+        If numButtonsPerLine <= 0 Or numButtonsPerLine > 64 Then On Error GoTo 0 : Throw New ArgumentException("Number of buttons must be between 1 and 64") : Exit Sub
         If numButtonsPerLine < 64 Then
             For i As Integer = numButtonsPerLine + 1 To 64
                 labels(i) = Nothing
@@ -72,7 +72,7 @@ Public Class invertRoutingMatrix
         Next
 
         For i As Integer = 1 To numLines
-            If selections(i) < 0 Or selections(i) > numButtonsPerLine Then Throw New ArgumentException("All selections must be non-negative and not greater than number of buttons") : Exit Sub
+            If selections(i) < 0 Or selections(i) > numButtonsPerLine Then On Error GoTo 0 : Throw New ArgumentException("All selections must be non-negative and not greater than number of buttons") : Exit Sub
         Next
 
         par = _parent
@@ -214,10 +214,10 @@ Public Class invertRoutingMatrix
         For i As Integer = 1 To numLines
             labels(i).visible = True
         Next
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To 8
             labelsX1(i).visible = True
         Next
-        For i = 1 To 32
+        For i = 1 To 64
             labelsX2(i).visible = True
         Next
 
@@ -234,10 +234,10 @@ Public Class invertRoutingMatrix
         For i As Integer = 1 To numLines
             labels(i).visible = False
         Next
-        For i As Integer = 1 To 4
+        For i As Integer = 1 To 8
             labelsX1(i).visible = False
         Next
-        For i = 1 To 32
+        For i = 1 To 64
             labelsX2(i).visible = False
         Next
 

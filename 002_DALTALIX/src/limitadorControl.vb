@@ -54,6 +54,12 @@ Public Class limitadorControl
         createControls()
         createLabels()
         createBox()
+        ' The boxes start at their Minimum; the setters put the initial values in them.
+        setThreshold(thres)
+        setRatio(ratio)
+        setAttack(attack)
+        setRelease(release)
+        setSoftKnee(softKnee)
 
     End Sub
 
@@ -373,8 +379,10 @@ Public Class limitadorControl
 
         On Error Resume Next
 
-        ' The field is set before the control, so the ValueChanged handler finds them equal and
-        ' stays silent.
+        ' Clamped to the control's -100..23, which rejects a Value outside it. The field is set
+        ' before the control, so the ValueChanged handler finds them equal and stays silent.
+        If val < -100 Then val = -100
+        If val > 23 Then val = 23
         Me.thres = val
         thresControl.Value = Me.thres
 
@@ -422,6 +430,8 @@ Public Class limitadorControl
 
         On Error Resume Next
 
+        If val < 0 Then val = 0
+        If val > 24 Then val = 24
         Me.softKnee = val
         softKneeControl.Value = Me.softKnee
 
@@ -531,6 +541,7 @@ Public Class limitadorControl
 
         For i As Integer = 1 To 5
             labels(i).Visible = True
+            labelsUnits(i).Visible = True
         Next
 
         bypassControl.show()
@@ -551,6 +562,7 @@ Public Class limitadorControl
 
         For i As Integer = 1 To 5
             labels(i).Visible = False
+            labelsUnits(i).Visible = False
         Next
 
         bypassControl.hide()

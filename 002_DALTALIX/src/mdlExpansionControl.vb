@@ -358,7 +358,7 @@ Public Class mdlExpansionControl
     ''' <summary>
     ''' Callers must pass 1 to NUM_CIERRES, since slot 0 has no buttons. The status button is
     ''' enabled only for outputs, because an input's state is read from the hardware through
-    ''' RefrescaCierresAddres_Entrada.
+    ''' RefrescaCierresAddres_Entrada, and never while the A1 option locks the closures.
     ''' </summary>
     Private Sub UpdateGUI(ByVal Indice As Integer)
 
@@ -367,7 +367,7 @@ Public Class mdlExpansionControl
             If cmdStatusCierres(Indice).Enabled = True Then cmdStatusCierres(Indice).Enabled = False
         Else
             EscribeAddressCierre(Indice, CIERRE_SALIDA)
-            If cmdStatusCierres(Indice).Enabled = False Then cmdStatusCierres(Indice).Enabled = True
+            If cmdStatusCierres(Indice).Enabled = False And Not cnfMdlExp(IND_CONF_A1) Then cmdStatusCierres(Indice).Enabled = True
         End If
 
         If Cir(Indice).Trigger = True Then
@@ -666,6 +666,7 @@ Public Class mdlExpansionControl
         control.setDatos(Sender.tabindex, Me.goParamMicAvan(Sender.tabindex).enable, Me.goParamMicAvan(Sender.tabindex).entrada, Me.goParamMicAvan(Sender.tabindex).prioridad, Me.goParamMicAvan(Sender.tabindex).atenuador, Me.goParamMicAvan(Sender.tabindex).cierreSalida, Me.goParamMicAvan(Sender.tabindex).subMap, Me.goParamMicAvan(Sender.tabindex).salida)
 
         Popup.ShowDialog()
+        Popup.Dispose()
     End Sub
 
     ''' <summary>

@@ -220,6 +220,9 @@ Public Class mdlParamsMicAvan
     End Sub
 
     Private Sub txtparam_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' A number too large for an Integer fails in CInt; execution resumes inside the branch,
+        ' which reverts the box like any other bad entry.
+        On Error Resume Next
         Dim index As Object
 
         index = sender.tabindex()

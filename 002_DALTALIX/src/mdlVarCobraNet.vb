@@ -2121,6 +2121,94 @@ Module mdlVarCobraNet
             OID_rxSubMap = ""
         End Select
 
+      Case 5
+        Select Case subCanalBundle
+          Case 1
+            OID_rxSubMap = rxSubMap1B5
+          Case 2
+            OID_rxSubMap = rxSubMap2B5
+          Case 3
+            OID_rxSubMap = rxSubMap3B5
+          Case 4
+            OID_rxSubMap = rxSubMap4B5
+          Case 5
+            OID_rxSubMap = rxSubMap5B5
+          Case 6
+            OID_rxSubMap = rxSubMap6B5
+          Case 7
+            OID_rxSubMap = rxSubMap7B5
+          Case 8
+            OID_rxSubMap = rxSubMap8B5
+          Case Else
+            OID_rxSubMap = ""
+        End Select
+
+      Case 6
+        Select Case subCanalBundle
+          Case 1
+            OID_rxSubMap = rxSubMap1B6
+          Case 2
+            OID_rxSubMap = rxSubMap2B6
+          Case 3
+            OID_rxSubMap = rxSubMap3B6
+          Case 4
+            OID_rxSubMap = rxSubMap4B6
+          Case 5
+            OID_rxSubMap = rxSubMap5B6
+          Case 6
+            OID_rxSubMap = rxSubMap6B6
+          Case 7
+            OID_rxSubMap = rxSubMap7B6
+          Case 8
+            OID_rxSubMap = rxSubMap8B6
+          Case Else
+            OID_rxSubMap = ""
+        End Select
+
+      Case 7
+        Select Case subCanalBundle
+          Case 1
+            OID_rxSubMap = rxSubMap1B7
+          Case 2
+            OID_rxSubMap = rxSubMap2B7
+          Case 3
+            OID_rxSubMap = rxSubMap3B7
+          Case 4
+            OID_rxSubMap = rxSubMap4B7
+          Case 5
+            OID_rxSubMap = rxSubMap5B7
+          Case 6
+            OID_rxSubMap = rxSubMap6B7
+          Case 7
+            OID_rxSubMap = rxSubMap7B7
+          Case 8
+            OID_rxSubMap = rxSubMap8B7
+          Case Else
+            OID_rxSubMap = ""
+        End Select
+
+      Case 8
+        Select Case subCanalBundle
+          Case 1
+            OID_rxSubMap = rxSubMap1B8
+          Case 2
+            OID_rxSubMap = rxSubMap2B8
+          Case 3
+            OID_rxSubMap = rxSubMap3B8
+          Case 4
+            OID_rxSubMap = rxSubMap4B8
+          Case 5
+            OID_rxSubMap = rxSubMap5B8
+          Case 6
+            OID_rxSubMap = rxSubMap6B8
+          Case 7
+            OID_rxSubMap = rxSubMap7B8
+          Case 8
+            OID_rxSubMap = rxSubMap8B8
+          Case Else
+            OID_rxSubMap = ""
+        End Select
+
       Case Else
         OID_rxSubMap = ""
     End Select

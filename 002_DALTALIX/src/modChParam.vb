@@ -172,6 +172,7 @@ Public Class panel
         If Me.num > 16 Or Me.num <= 0 Then
             Dim myException As New ArgumentException( _
             "Number of controllers must be between 1 and 16")
+            On Error GoTo 0
             Throw myException
         Else
             If Me.num < 16 Then

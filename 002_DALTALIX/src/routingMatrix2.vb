@@ -50,6 +50,7 @@ Public Class routingMatrix2
         ' Lines must be 1 to 16, buttons 1 to 32, and each selection 0 to numButtonsPerLine.
         If numLines <= 0 Or numLines > 16 Then
             Dim e As New ArgumentException("Number of lines must be between 1 and 16")
+            On Error GoTo 0
             Throw (e)
             Exit Sub
         Else
@@ -63,6 +64,7 @@ Public Class routingMatrix2
         End If
         If numButtonsPerLine <= 0 Or numButtonsPerLine > 32 Then
             Dim e As New ArgumentException("Number of buttons must be between 1 and 32")
+            On Error GoTo 0
             Throw (e)
             Exit Sub
         Else
@@ -85,6 +87,7 @@ Public Class routingMatrix2
         For i As Integer = 1 To Me.numLines
             If Me.selections(i) < 0 Or Me.selections(i) > Me.numButtonsPerLine Then
                 Dim e As New ArgumentException("All selections must be non-negative and not greater than number of buttons")
+                On Error GoTo 0
                 Throw (e)
                 Exit Sub
             End If
@@ -122,13 +125,13 @@ Public Class routingMatrix2
     End Sub
 
     Public Sub DisableButtonsRouter()
-        For i As Integer = 1 To 16
+        For i As Integer = 1 To Me.numLines
             Me.lines(i).Enabled = False
         Next
     End Sub
 
     Public Sub EnableButtonsRouter()
-        For i As Integer = 1 To 16
+        For i As Integer = 1 To Me.numLines
             Me.lines(i).Enabled = True
         Next
     End Sub

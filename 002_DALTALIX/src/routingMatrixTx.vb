@@ -30,6 +30,7 @@ Public Class routingMatrixTx
         ' The limit of 32 matches the upper bound of lines, selections and labels. All of them are
         ' used from index 1.
         If numLines <= 0 Or numLines > 32 Then
+            On Error GoTo 0
             Throw New ArgumentException("Number of lines must be between 1 and 32")
             Return
         End If
@@ -42,6 +43,7 @@ Public Class routingMatrixTx
             Next
         End If
         If numButtonsPerLine <= 0 Or numButtonsPerLine > 32 Then
+            On Error GoTo 0
             Throw New ArgumentException("Number of buttons must be between 1 and 32")
             Return
         End If
@@ -55,6 +57,7 @@ Public Class routingMatrixTx
             ' A value of 0 passes this check.
             selections(i) = _selected(i)
             If selections(i) < 0 Or selections(i) > numButtonsPerLine Then
+                On Error GoTo 0
                 Throw New ArgumentException("All selections must be non-negative and not greater than number of buttons")
                 Return
             End If

@@ -261,7 +261,8 @@ Module saving
                     bw.Seek(((index - 1) * 2 + (index2 - 1)) * Len(CDec(0)) + offset, System.IO.SeekOrigin.Begin)
                     bw.Write(delay(index, index2))
                 Case "noise"
-                    bw.Seek((index - 1) * Len(CDec(0)) + offset, System.IO.SeekOrigin.Begin)
+                    ' Each generator holds two slots, level and mute, so pink noise starts two in.
+                    bw.Seek((index - 1) * 2 * Len(CDec(0)) + offset, System.IO.SeekOrigin.Begin)
                     If index = 1 Then
                         bw.Write(whiteNoise(1))
                         bw.Write(whiteNoise(2))
@@ -335,9 +336,13 @@ Module saving
             Exit Sub
         End If
 
-        ' The reads must follow saveAll's write order exactly. If the file is short or cannot be
-        ' opened, the failing reads are skipped, so those fields keep their previous values, and
-        ' setAll still runs.
+        ' The reads must follow saveAll's write order exactly, 831 values of 8 bytes. A missing
+        ' or shorter file is not loaded, so nothing is mixed into the current values and setAll
+        ' does not run.
+        If Not System.IO.File.Exists(filePath) OrElse FileLen(filePath) < 831 * Len(CDbl(0)) Then
+            pleaseWait.Close()
+            Exit Sub
+        End If
         Using br As New System.IO.BinaryReader(System.IO.File.OpenRead(filePath))
 
             ' input gains
@@ -852,10 +857,12 @@ Module saving
             ' InStr returns 0 when the separator is not found. Any position greater than 0 counts
             ' as found.
             If Resultado Then
+                ' The value is taken off Origen even when it is no number, so the next call reads
+                ' the next one; a value that is no number gives False and leaves Destino as it was.
                 AuxCadena = Mid(Origen, 1, Resultado - 1)
-                Destino = CDbl(AuxCadena)
                 Origen = Mid(Origen, Resultado + 1)
-                SacaDatos = True
+                SacaDatos = IsNumeric(AuxCadena)
+                If SacaDatos Then Destino = CDbl(AuxCadena)
             Else
                 SacaDatos = False
             End If

@@ -31,7 +31,7 @@ Public Class selectButton
         butt.FlatStyle = FlatStyle.Flat
         butt.SetBounds(x_Pos, y_Pos, width, height)          'Set button size and position
         butt.Parent = par                                    'Set button parent
-        butt.Show()                                          'Show button
+        butt.Visible = visible                               'Show button unless asked hidden
 
     End Sub
     ''' <summary>

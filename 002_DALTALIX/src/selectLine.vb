@@ -98,6 +98,9 @@ Public Class selectLine
             buttons(i).enable()
         Catch ex As Exception
             MsgBox(i)
+            ' No such button: the current selection stays, picked as before.
+            buttons(selection).enable()
+            Return
         End Try
         selection = i
         ' The event carries the line index, not the button; listeners read the new button with

@@ -17,6 +17,7 @@ Public Class selectLineTx
         num = _numButtons
         selection = _selected
         If num <= 0 Or num > 24 Then                                'Initialization errors
+            On Error GoTo 0
             Throw New System.ArgumentException("Number of buttons must be between 1 and 24")
             Exit Sub
         End If
@@ -26,6 +27,7 @@ Public Class selectLineTx
             Next
         End If
         If selection < 0 Or selection > num Then
+            On Error GoTo 0
             Throw New System.ArgumentException("Selection must be non-negative and not greater than number of buttons")
             Exit Sub
         End If
@@ -113,6 +115,8 @@ Public Class selectLineTx
     End Sub
     Private Sub buttonSelected(ByVal i As Integer)
         On Error Resume Next
+        ' Only 0 to num are buttons; anything else leaves the selection as it is.
+        If i < 0 Or i > num Then Exit Sub
         ' Clearing the old button first means picking the current one again leaves it picked.
         buttons(selection).disable()                         'all subclasses of selectButton will be disabled directly here
         buttons(i).enable()
@@ -131,6 +135,8 @@ Public Class selectLineTx
         For i As Integer = 0 To num
             buttons(i).show()
         Next
+        lab.Visible = True
+        sign.Show()
     End Sub
     Public Sub hide()
         On Error Resume Next
@@ -138,6 +144,8 @@ Public Class selectLineTx
         For i As Integer = 0 To num
             buttons(i).hide()
         Next
+        lab.Visible = False
+        sign.Hide()
     End Sub
     Public Event selectionChange(ByVal i As Integer)
     Private WithEvents lab As New Label

@@ -49,6 +49,7 @@ Public Class sign
         ' previous state.
         gr.FillEllipse(brush, New Rectangle(0, 0, picWidth, picHeight))
         Me.Image = picture
+        brush.Dispose()
     End Sub
     Public Sub activate()
         On Error Resume Next

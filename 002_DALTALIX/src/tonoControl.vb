@@ -91,8 +91,8 @@ Public Class tonoControl
         Me.tonoController.Parent = Me.par
         Me.tonoController.SetBounds(x_Pos, y_Pos + 30, 50, 250)
 
-        Me.tonoController.MaxValue = 0
-        Me.tonoController.MinValue = -100
+        Me.tonoController.MaxValue = Me.max
+        Me.tonoController.MinValue = Me.min
 
         Me.tonoController.ShowValue = NewController.chooseText.Up
         Me.tonoController.BorderWidth = 0

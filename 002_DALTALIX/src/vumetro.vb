@@ -91,9 +91,10 @@ Public Class vumetro
     ''' </summary>
     Private Sub update(ByVal oldVal As Integer) Handles Me.valueChanged
         Dim i As Integer
-        ' Int rounds down, so a negative value gives a negative start. Max clamps it so the loop
-        ' starts at brick 1.
-        For i = Math.Max(Int(val * numBricks / 100), 0) + 1 To numBricks
+        ' The same (val + 1) as the lighting loop below, so a value shows the same bricks whether
+        ' it was reached rising or falling. Int rounds down, so a negative value gives a negative
+        ' start. Max clamps it so the loop starts at brick 1.
+        For i = Math.Max(Int((val + 1) * numBricks / 100), 0) + 1 To numBricks
             Me.bricks(i).deactivate()
         Next
 

@@ -170,6 +170,10 @@ Friend Class clsProtocoloComunicacion
             estadoComunicaciones = SIN_CONEXION
             Indice_Refresco = INDICE_INSERCION
             versionEquipo = ""
+            ' Probing, retries and sending stop with the link; Conectar starts the probe again.
+            tmrEquipo.Enabled = False
+            tmrTimeOut.Enabled = False
+            TmrEnvio.Enabled = False
         End If
     End Sub
     Function EstadoConexionEquipo() As Integer
@@ -182,9 +186,9 @@ Friend Class clsProtocoloComunicacion
     '********************************************
     Sub configComandoConexion(ByVal Cmd As String, ByVal RespuestaCmd As String, ByVal InicioRsp As Integer, ByVal TopeRsp As Integer)
         On Error Resume Next
-        ' The start must be below the end. Through the two-argument overload, a one-character
-        ' reply gives 1 < 1, so it is rejected with PARAMETROS_INCORRECTOS.
-        If Not Trim(Cmd) = "" And Not Trim(RespuestaCmd) = "" And InicioRsp < TopeRsp Then
+        ' TopeRsp is a character count, so only the start is checked: it must fall within the
+        ' expected reply.
+        If Not Trim(Cmd) = "" And Not Trim(RespuestaCmd) = "" And InicioRsp <= Len(RespuestaCmd) Then
             comandoEquipoCorrecto.Comando = Cmd
             comandoEquipoCorrecto.Respuesta = RespuestaCmd
             comandoEquipoCorrecto.PrincipioRespuesta = InicioRsp
@@ -404,7 +408,8 @@ el:
             sckUDP.SendData(Chr(STX) & comandoEquipoCorrecto.Comando & Chr(ETX))
             tmrTimeOut.Enabled = True
         End If
-        tmrEquipo.Enabled = True
+        ' A reply that arrived meanwhile may have ended the probing: it goes on only while connecting.
+        If estadoComunicaciones = CONECTANDO Then tmrEquipo.Enabled = True
     End Sub
     Private Sub DesconexionEquipo_Elapsed()
         On Error Resume Next
