@@ -15,6 +15,26 @@ Public Class ArranqueYConexionTests
     End Sub
 
     <Fact>
+    Public Sub PanelesMuestranLosValoresConLosQueSeCrean()
+        Programa.UI(Sub()
+                        Dim ventana As New PopupForm
+                        ' Built as inputControl, modChParam and eqControl build them.
+                        Dim compresor As New compresorControl(1, 0, 0, ventana, 0, 2, 10, 100, 6, False)
+                        Dim limitador As New limitadorControl(1, 200, 0, ventana, 0, 2, 10, 100, 6, False)
+                        For Each panel As Object In {compresor, limitador}
+                            Assert.Equal(2D, Programa.Campo(Of NumericUpDown)(panel, "ratioControl").Value)
+                            Assert.Equal(10D, Programa.Campo(Of NumericUpDown)(panel, "attackControl").Value)
+                            Assert.Equal(100D, Programa.Campo(Of NumericUpDown)(panel, "releaseControl").Value)
+                            Assert.Equal(6D, Programa.Campo(Of NumericUpDown)(panel, "softKneeControl").Value)
+                        Next
+                        Dim banda As bandControl = New eqControl(1, 0, 300, ventana, 400, 200).getBand(3)
+                        Assert.Equal(1000D, Programa.Campo(Of NumericUpDown)(banda, "freqControl").Value)
+                        Assert.Equal(0.1D, Programa.Campo(Of NumericUpDown)(banda, "bndwControl").Value)
+                        ventana.Dispose()
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IpNoValidaLoDiceYNoEnviaNada()
         If Programa.Estado() <> "Desconectado" Then Programa.Pulsa("Desconectar")
         Dim sondeos As Integer = Programa.Unidad.Comandos("e").Count
@@ -71,8 +91,17 @@ Public Class ConexionTests
     <Fact>
     Public Sub UnidadPerdidaPasaADesconectado()
         Programa.Conecta()
+        Programa.Escribe(Programa.UI(Function() gni2.getLinController(2)), -6)
+        Assert.True(Programa.Llega(OID_GananciaE(2), CInt(aPV(-6))))
         unidad.Detiene()
         Try
+            ' Once the library has lost the unit, and before the window says so, Cargar Estado
+            ' reads nothing: the values stay as they were.
+            Dim estado As Integer
+            Assert.True(Programa.Cumple(Function() Not Connection.a.FbDSPActivo(estado), 30))
+            Assert.True(Programa.UI(Function() Programa.Control(Of Button)("Cargar Estado DALTALIX").Enabled))
+            Programa.Pulsa("Cargar Estado DALTALIX")
+            Assert.Equal(-6.0, Programa.UI(Function() inGains(2)))
             Assert.True(Programa.Espera(Function() main2.infoLabel.Text = "Desconectado", 30))
         Finally
             unidad.Inicia()

@@ -79,6 +79,25 @@ Public Class LibreriaTests
     End Sub
 
     <Fact>
+    Public Sub PFinishMientrasConectaDejaDeSondear()
+        ' A peer that answers nothing, so the library keeps probing it while it connects.
+        Dim par As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Loopback, 2002))
+        Dim origen As New Net.IPEndPoint(Net.IPAddress.Any, 0)
+        Dim otro As New clsDALTALIX
+        otro.PStart("127.0.0.1", "2002")
+        Assert.True(Programa.Cumple(Function() par.Available > 0))
+        otro.PFinish()
+        Threading.Thread.Sleep(300)
+        Do While par.Available > 0
+            par.Receive(origen)
+        Loop
+        Threading.Thread.Sleep(1500)
+        Assert.Equal(0, par.Available)
+        otro.Close()
+        par.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnSetSoloSeEnviaSiCambiaElValor()
         Dim comando As String = "F" & OID_GananciaE(7) & "|" & CInt(aPV(-9)) & "@"
         Dim ok As Integer

@@ -12,6 +12,14 @@ Public Class PantallasTests
         Assert.True(Programa.Llega(OID_GananciaE(3), CInt(aPV(-5))))
         Programa.Escribe(Programa.UI(Function() gno2.getLinController(6)), 2)
         Assert.True(Programa.Llega(OID_GananciaS(6), CInt(aPV(2))))
+        ' A box left holding no number shows the fader's value again.
+        Dim fader As NewController = Programa.UI(Function() gno2.getLinController(6))
+        Dim caja As NumericTextBox = Programa.Campo(Of NumericTextBox)(fader, "valText")
+        Programa.UI(Sub()
+                        caja.Text = "-,"
+                        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(caja, {EventArgs.Empty})
+                    End Sub)
+        Assert.Equal(Programa.UI(Function() fader.Value & "dB"), Programa.UI(Function() caja.Text))
     End Sub
 
     <Fact>
@@ -48,6 +56,12 @@ Public Class PantallasTests
     Public Sub MatrizDeRutadoGuardaUnoMenosQueLaSeleccion()
         Programa.UI(Sub() mat2.getLine(7).Selection = 4)
         Assert.True(Programa.Llega(OID_Router(7), 3))
+        ' Repainting a line reuses its header labels: the window gains no controls.
+        Dim controles As Integer = Programa.UI(Function() main2.Controls.Count)
+        For i As Integer = 1 To 3
+            Programa.UI(Sub() mat2.getLine(7).Refresh())
+        Next
+        Assert.Equal(controles, Programa.UI(Function() main2.Controls.Count))
     End Sub
 
     <Fact>
@@ -101,6 +115,8 @@ Public Class PantallasTests
     <Fact>
     Public Sub BundlesYSubmaps()
         Programa.Pulsa("Bundles")
+        ' The panel's own title shows beside the window's name.
+        Assert.Equal(2, Programa.UI(Function() bundlesControlForm.Controls.OfType(Of Label)().Count(Function(l) l.Text = "Control Bundles")))
         Programa.UI(Sub() Programa.Campo(Of NumericUpDown())(ObjBundle, "nupBundleRx")(2).Value = 1234)
         Assert.True(Programa.Llega(OID_rxBundle(2), 1234))
         Programa.UI(Sub() Programa.Campo(Of NumericUpDown())(ObjBundle, "nupBundleTx")(3).Value = 77)
@@ -194,6 +210,8 @@ Public Class ModuloYEquipoTests
                         Programa.Control(Of Button)("Aceptar", ventana).PerformClick()
                     End Sub)
         Assert.True(Programa.Cumple(Function() unidad.ParamMicAvan(2).StartsWith("1,3,1,0,5,7,255,9,255")))
+        ' The popup read the unit again: closure 2, an output, keeps its state button locked by A1.
+        Assert.False(Programa.UI(Function() Programa.Campo(Of Button())(ObjMdlExpansion, "cmdStatusCierres")(2).Enabled))
         Programa.Clic(Casilla("Configuración Microfonos Avan."))
         Programa.Clic(Casilla("Atenuador pulsación micrófono A1"))
         Programa.Clic(Casilla("Control local de micrófonos A1"))

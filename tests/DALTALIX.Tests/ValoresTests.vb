@@ -38,6 +38,14 @@ Public Class ValoresTests
         Assert.Equal(CInt(aThresHoldPuntoFijo(-10)), Programa.Registro(OID_Limiter_ThresHold(2)))
         Assert.Equal(CInt(aPV(-7)), Programa.Registro(OID_GananciaS(3)))
         Assert.Equal(-7, Programa.UI(Function() gno2.getLinController(3).Value))
+        ' A value that is no number is skipped, and the ones after it still load.
+        Dim texto As String = IO.File.ReadAllText(archivo)
+        IO.File.WriteAllText(archivo, "x" & texto.Substring(texto.IndexOf("|"c)))
+        Programa.UI(Sub() outGains(3) = 0)
+        Programa.PulsaSinEsperar("Cargar Preset Archivo")
+        Programa.Responde("Selección de Preset", archivo, "Open")
+        Assert.NotNull(Programa.CierraAviso())
+        Assert.Equal(-7.0, Programa.UI(Function() outGains(3)))
     End Sub
 
     <Fact>
