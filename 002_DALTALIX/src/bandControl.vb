@@ -81,8 +81,8 @@ Public Class bandControl
         ' at +49, rows 24 px apart.
         gainControl.SetBounds(x_Pos + 3, y_Pos + 49, slWidth + 8, 140)
 
-        gainControl.MaxValue = 12
-        gainControl.MinValue = -18
+        gainControl.MaxValue = gainMax
+        gainControl.MinValue = gainMin
         gainControl.ShowValue = NewController.chooseText.Up
         gainControl.BorderWidth = 0
         gainControl.TickFrequency = 2
