@@ -21,8 +21,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
 
 #Region "Definicion de constantes para devolver los errores"
     ''' <summary>
-    ''' These status codes are written to every Ok argument. PGetCierre and PGetConfigCierres use
-    ''' the literal 2 in place of ER_PARAMETROS, so those two must change together with it.
+    ''' These status codes are written to every Ok argument.
     ''' </summary>
     Public ER_GENERICO As Integer = 0
     Public OK As Integer = 1
@@ -425,9 +424,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         Dim intEstado As Integer
         ComandoInicial = New clsProtocoloComunicacion.tValidezEquipo
         intEstado = daltalix.EstadoConexionEquipo
-        ' Does nothing unless the connection state reads 7. The full register read is queued
-        ' before Conectar is called.
-        If intEstado = 7 Then
+        ' Does nothing unless the link is SIN_CONEXION. The full register read is queued before
+        ' Conectar is called.
+        If intEstado = clsProtocoloComunicacion.SIN_CONEXION Then
             daltalix.DireccionIP = dir_ip
             daltalix.Puerto = puerto
             ' The probe command and the reply it expects are handed to the protocol object before
@@ -446,9 +445,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         Dim estado As Integer
         estado = daltalix.EstadoConexionEquipo
-        ' Acts in every state except 7. With SncRo and SncRw cleared, DiTipoDeError reports
-        ' EQUIPO_SINCRONIZANDOSE after the next connection until the dump completes.
-        If Not estado = 7 Then
+        ' Acts in every state except SIN_CONEXION. With SncRo and SncRw cleared, DiTipoDeError
+        ' reports EQUIPO_SINCRONIZANDOSE after the next connection until the dump completes.
+        If Not estado = clsProtocoloComunicacion.SIN_CONEXION Then
             daltalix.Desconectar()
             EstadoEquipo = False
             SncRo = False
@@ -508,17 +507,17 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
 
     Public Sub PGetBundleEntrada(ByVal Bundle As Integer, ByRef Ok As Integer, ByRef Dato As Integer)
         On Error Resume Next
-        Dim Resultado As Integer
+        Dim Resultado As Boolean
         Dato = 0
-        Resultado = CInt(EjecutaProcedimientoGet(P_GETBUNDLEENTRADA, Bundle, MIN_RX_BUNDLE, MAX_RX_BUNDLE, Dato))
+        Resultado = EjecutaProcedimientoGet(P_GETBUNDLEENTRADA, Bundle, MIN_RX_BUNDLE, MAX_RX_BUNDLE, Dato)
         Ok = DiTipoDeError(Resultado)
     End Sub
 
     Public Sub PGetBundleSalida(ByVal Bundle As Integer, ByRef Ok As Integer, ByRef Dato As Integer)
         On Error Resume Next
-        Dim Resultado As Integer
+        Dim Resultado As Boolean
         Dato = 0
-        Resultado = CInt(EjecutaProcedimientoGet(P_GETBUNDLESALIDA, Bundle, MIN_TX_BUNDLE, MAX_TX_BUNDLE, Dato))
+        Resultado = EjecutaProcedimientoGet(P_GETBUNDLESALIDA, Bundle, MIN_TX_BUNDLE, MAX_TX_BUNDLE, Dato)
         Ok = DiTipoDeError(Resultado)
     End Sub
 
@@ -527,9 +526,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         'Se pasa el canal que se quiere ver en términos lógicos, es decir del 1 al 8
 
         On Error Resume Next
-        Dim Resultado As Integer
+        Dim Resultado As Boolean
         Dato = 0
-        Resultado = CInt(EjecutaProcedimientoSetSubCanal(P_GETTXSUBMAP, Bundle, Canal, Dato))
+        Resultado = EjecutaProcedimientoSetSubCanal(P_GETTXSUBMAP, Bundle, Canal, Dato)
         Ok = DiTipoDeError(Resultado)
     End Sub
 
@@ -538,9 +537,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         'Dato=0 el canal no esta asignado
         'Se pasa el canal que se quiere ver en términos lógicos, es decir del 1 al 8
         On Error Resume Next
-        Dim Resultado As Integer
+        Dim Resultado As Boolean
         Dato = 0
-        Resultado = CInt(EjecutaProcedimientoSetSubCanal(P_GETRXSUBMAP, Bundle, Canal, Dato))
+        Resultado = EjecutaProcedimientoSetSubCanal(P_GETRXSUBMAP, Bundle, Canal, Dato)
         Ok = DiTipoDeError(Resultado)
     End Sub
 
@@ -716,8 +715,8 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
 
     Public Sub PSetBundleEntrada(ByVal BundleEntrada As Integer, ByVal vBundle As Integer, ByRef Ok As Integer)
         On Error Resume Next
-        Dim Resultado As Integer
-        Resultado = CInt(EjecutaProcedimientoSet(P_SETBUNDLEENTRADA, BundleEntrada, MIN_RX_BUNDLE, MAX_RX_BUNDLE, vBundle, MIN_VALOR_BUNDLE, MAX_VALOR_BUNDLE))
+        Dim Resultado As Boolean
+        Resultado = EjecutaProcedimientoSet(P_SETBUNDLEENTRADA, BundleEntrada, MIN_RX_BUNDLE, MAX_RX_BUNDLE, vBundle, MIN_VALOR_BUNDLE, MAX_VALOR_BUNDLE)
         Ok = DiTipoDeError(Resultado)
 
     End Sub
@@ -749,7 +748,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         Dim Resultado As Boolean
         ' RX submap values run from 0 to 40. TX submap values run from 0 to 8.
-        Resultado = EjecutaProcedimientoSetSubCanal(P_SETRXSUBMAP, Bundle, Canal, Vcanal, MIN_VALOR_TX_SUB_CANAL, 40)
+        Resultado = EjecutaProcedimientoSetSubCanal(P_SETRXSUBMAP, Bundle, Canal, Vcanal, MIN_VALOR_RX_SUB_CANAL, MAX_VALOR_RX_SUB_CANAL)
         Ok = DiTipoDeError(Resultado)
     End Sub
 
@@ -790,7 +789,6 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
     End Sub
 
     Public Sub PSetPreset(ByVal Accion As Boolean, ByRef Ok As Integer)
-        On Error Resume Next
         On Error Resume Next
         Dim Resultado As Boolean
         Dim String_Param As String
@@ -1009,13 +1007,13 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         'Devuelve el valor del cierre que se ha pedido. INDICANDO si el que se ha pedido está seteado como entrada o salida
         'Es decir, si está seteado como salida devuelve un error porque no tendría sentido
         On Error Resume Next
-        ' Reads the cached state from the last monitor reply. 2 is the value of ER_PARAMETROS and
-        ' is returned without checking the connection.
+        ' Reads the cached state from the last monitor reply. ER_PARAMETROS is returned without
+        ' checking the connection.
         If Cierre >= CIERRE1 And Cierre <= CIERRE16 Then
             Act = Activo(Cierre)
             Ok = DiTipoDeError(True)
         Else
-            Ok = 2
+            Ok = ER_PARAMETROS
         End If
     End Sub
 
@@ -1047,14 +1045,14 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         'Alt: Indica si la salida está activada mediante un cierre en corto o en circuito abierto
         'Los valores de los parametros de entrada sal y alt vienen dados por la capa renic
         On Error Resume Next
-        ' Cached from the last monitor reply. An out-of-range index gives 2 (ER_PARAMETROS)
-        ' whatever the connection state.
+        ' Cached from the last monitor reply. An out-of-range index gives ER_PARAMETROS whatever
+        ' the connection state.
         If Indice >= CIERRE1 And Indice <= CIERRE16 Then
             Sal = Salida(Indice)
             Alt = Alto(Indice)
             Ok = DiTipoDeError(True)
         Else
-            Ok = 2
+            Ok = ER_PARAMETROS
         End If
     End Sub
 
@@ -2068,12 +2066,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
     Private Function DevuelveCaracterHexa(ByVal cad As String) As Integer
         On Error Resume Next
         'DevuelveCaracterHexa contiene el valor del caracter hexadecimal situado en la cadena cad
-        Dim Numero As String
         Dim Resultado As Integer
 
-        Numero = cad
-
-        Select Case Numero
+        Select Case cad
             Case "A"
                 Resultado = 10
             Case "B"
@@ -2094,8 +2089,8 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         'calculaDirHMI: coge una dirección de los dsp y la transforma en una dirección de la hmi
         'dir: dirección obtenida a partir del dato
-        If addrHMI >= 499715 And addrHMI <= 500054 Then
-            calculaDirHMI = addrHMI - 499715
+        If addrHMI >= BASE_RO + OFFSET_RO And addrHMI <= BASE_RO + MAX_RO Then
+            calculaDirHMI = addrHMI - (BASE_RO + OFFSET_RO)
         ElseIf addrHMI >= BASE_RW And addrHMI <= BASE_RW + MAX_RW Then
             calculaDirHMI = addrHMI - BASE_RW
         End If
@@ -2105,8 +2100,8 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         On Error Resume Next
         'calculaDirHMI: coge una dirección de los dsp y la transforma en una dirección de la hmi
         'dir: dirección obtenida a partir del dato
-        If addrHMI >= 499715 And addrHMI <= 500054 Then
-            calculaDirHMI = addrHMI - 499715
+        If addrHMI >= BASE_RO + OFFSET_RO And addrHMI <= BASE_RO + MAX_RO Then
+            calculaDirHMI = addrHMI - (BASE_RO + OFFSET_RO)
             tipo = TIPO_RO
         ElseIf addrHMI >= BASE_RW And addrHMI <= BASE_RW + MAX_RW Then
             calculaDirHMI = addrHMI - BASE_RW
@@ -2193,11 +2188,9 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         'EmpaquetaComandoHMI: Pone en la forma de protocolo un comando con su única cadena de parámetros
         'Addr: address hmi donde va ese parámetro
         'Parámetro: Valor que al que tiene que ir es
-        Dim Cadena As String
         ' Example: value -5 for address "7A118" gives "F7A118|-5@". It is sent in upper case, and
         ' upper-case echoes are cached only while synchronising.
-        Cadena = COMANDO_HMI.ToUpper & Addr & SEPARADOR & CStr(Parametro) & FIN_COMANDO
-        EmpaquetaComandoHMI = Cadena
+        EmpaquetaComandoHMI = COMANDO_HMI.ToUpper & Addr & SEPARADOR & CStr(Parametro) & FIN_COMANDO
     End Function
 
     Private Function EmpaquetaComando(ByVal Comando As Integer, ByVal Dato As String) As String
@@ -2385,7 +2378,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         ' The closure field holds four characters per closure for 16 closures: output, high,
         ' state, active. Example: "0101" is an input, high, state 0, active.
         auxCierres = Mid(Cadena, 1, fin)
-        For i = 1 To 16
+        For i = 1 To NUMERO_CIERRES
             Actual = Activo(i)
             Salida(i) = CBool(Mid(auxCierres, 1, 1))
             Alto(i) = CBool(Mid(auxCierres, 2, 1))
@@ -2523,13 +2516,13 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         V1 = CInt(Mid(version, 21, 1))   'versión mayor
         V2 = CInt(Mid(version, 23, 1))   'versión menor
         V3 = CInt(Mid(version, 25, 1))   'versión de revisión
-        If V1 > 2 Then
+        If V1 > VERSION1_CMD_N Then
             compruebaVersionSuperior2_3_0 = True
-        ElseIf V1 = 2 Then
-            If V2 > 3 Then
+        ElseIf V1 = VERSION1_CMD_N Then
+            If V2 > VERSION2_CMD_N Then
                 compruebaVersionSuperior2_3_0 = True
-            ElseIf V2 = 3 Then
-                If V3 >= 0 Then
+            ElseIf V2 = VERSION2_CMD_N Then
+                If V3 >= VERSION3_CMD_N Then
                     compruebaVersionSuperior2_3_0 = True
                 Else
                     compruebaVersionSuperior2_3_0 = False
@@ -2553,13 +2546,13 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
         V1 = CInt(Mid(version, 21, 1))   'versión mayor
         V2 = CInt(Mid(version, 23, 1))   'versión menor
         V3 = CInt(Mid(version, 25, 1))   'versión de revisión
-        If V1 > 2 Then
+        If V1 > VERSION1_CMD_N Then
             compruebaVersionSuperior2_3_4 = True
-        ElseIf V1 = 2 Then
-            If V2 > 3 Then
+        ElseIf V1 = VERSION1_CMD_N Then
+            If V2 > VERSION2_CMD_N Then
                 compruebaVersionSuperior2_3_4 = True
-            ElseIf V2 = 3 Then
-                If V3 >= 4 Then
+            ElseIf V2 = VERSION2_CMD_N Then
+                If V3 >= VERSION3_CMD_N_MIC_AVAN Then
                     compruebaVersionSuperior2_3_4 = True
                 Else
                     compruebaVersionSuperior2_3_4 = False
@@ -2640,14 +2633,14 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
 
 #Region "Mensaje de estado de equipo, recepción de datos e interrupción"
     ''' <summary>
-    ''' State 1 marks the unit connected and queues firmware-specific queries. From 2.3.0, n and x
-    ''' go on the priority queue. From 2.3.4, z and y1 to y16 go on the ordinary queue. States 2 and
-    ''' 8 change nothing. Every other state clears synchronisation.
+    ''' OK marks the unit connected and queues firmware-specific queries. From 2.3.0, n and x go on
+    ''' the priority queue. From 2.3.4, z and y1 to y16 go on the ordinary queue. ER_EQUIPO and
+    ''' PARAMETROS_INCORRECTOS change nothing. Every other state clears synchronisation.
     ''' </summary>
     Private Sub daltalix_EstadoComunicacion(ByVal Estado As Integer) Handles daltalix.EstadoComunicacion
         On Error Resume Next
         Select Case Estado
-            Case 1 'Reinic Conectar
+            Case clsProtocoloComunicacion.OK 'Reinic Conectar
                 'enviar los comandos iniciales
                 EstadoEquipo = True
                 If compruebaVersionSuperior2_3_0() Then
@@ -2675,8 +2668,8 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
                 End If
 
 
-            Case 2 'Reinic recibiendo
-            Case 6
+            Case clsProtocoloComunicacion.ER_EQUIPO 'Reinic recibiendo
+            Case clsProtocoloComunicacion.CONECTANDO
                 If EstadoEquipo = True Then
                     EstadoEquipo = False
                     ' The full read is queued again only on the change from connected to
@@ -2686,7 +2679,7 @@ Imports clszDaltalix80s02.Protocolo_De_Comunicaciones
                 End If
                 SncRo = False
                 SncRw = False
-            Case 8
+            Case clsProtocoloComunicacion.PARAMETROS_INCORRECTOS
             Case Else
                 If EstadoEquipo = True Then
                     EstadoEquipo = False

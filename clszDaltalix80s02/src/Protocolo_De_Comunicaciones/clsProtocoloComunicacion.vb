@@ -324,17 +324,17 @@ el:
 
     Private Sub socket_DataArrival(ByVal bytesTotal As Integer)
         On Error Resume Next
-        Dim Datoss As String
-        Datoss = ""
+        Dim Datos As String
+        Datos = ""
 
-        sckUDP.GetData(Datoss)
+        sckUDP.GetData(Datos)
         'Proceso Datos Recibidos
 
         'Detecto Actividad de Equipo
         'Los comandos de refresco avisan que
         'estoy conectado con el equipo
 
-        If InStr(Datoss, Mid(comandoActual, 1, Len(comandoActual) - 1), vbBinaryCompare) Then
+        If InStr(Datos, Mid(comandoActual, 1, Len(comandoActual) - 1), vbBinaryCompare) Then
             'Datos OK
             tmrTimeOut.Enabled = False
             nIntentos = 0
@@ -348,7 +348,7 @@ el:
         ' state is OK.
         If estadoComunicaciones = CONECTANDO Then
             'Compruebo si el equipo es el que se ha conectado
-            If compruebaEquipoCorrecto(Datoss) = True Then
+            If compruebaEquipoCorrecto(Datos) = True Then
                 'El Equipo Responde Correctamente con los datos adecuados
                 Enviando = False
                 estadoComunicaciones = OK
@@ -356,7 +356,7 @@ el:
                 ' retries run out.
                 tmrEquipo.Enabled = False
                 ' The trimmed probe reply is what getVersionEquipo returns.
-                versionEquipo = Datoss.Trim
+                versionEquipo = Datos.Trim
             Else
                 ' A reply from the wrong device keeps the probe running and raises the state event
                 ' again.
@@ -365,7 +365,7 @@ el:
             End If
             RaiseEvent EstadoComunicacion(estadoComunicaciones)
         ElseIf estadoComunicaciones = OK Then
-            RaiseEvent RecepcionDatos(estadoComunicaciones, Datoss, comandoActual)
+            RaiseEvent RecepcionDatos(estadoComunicaciones, Datos, comandoActual)
         End If
 
         ' Clearing Enviando lets the next queued command go out on the next 1 ms tick. Only one
@@ -463,7 +463,6 @@ el:
         On Error Resume Next
         Dim cmd As String
         cmd = ""
-        On Error Resume Next
         ' The timer is paused during the send so ticks cannot overlap.
         TmrEnvio.Enabled = False
         If Not Enviando Then
