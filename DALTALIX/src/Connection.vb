@@ -7,10 +7,10 @@ Imports System.Net
 ''' </summary>
 Module Connection
     ' conexion unica de clase
-    Public WithEvents a As New clszDaltalix80s02.clsDALTALIX
+    Public WithEvents equipo As New clszDaltalix80s02.clsDALTALIX
     Public readFromFile As Boolean
     Public lineFree As Boolean
-    Public connectionState As Integer                       ' 0=disconnected, 1=connecting, 2=connected
+    Public connectionState As Integer                       ' a ConnectionStates value
 
     ''' <summary>
     ''' The states main2.setState shows. activate sets Syncing, and the DSP-ready timer sets active.
@@ -36,45 +36,44 @@ Module Connection
         Dim Address As String = Trim(ipbox.Text)
 
         If IsIpAddressValid(Address) Then
-            ' State 1 is "connecting" per connectionState. The connect timer takes over from here.
-            main2.setState(1)
+            ' The connect timer takes over from here.
+            main2.setState(ConnectionStates.Connecting)
             ' PFinish ends any session before PStart opens a new one. disconnect uses the same
             ' call.
-            a.PFinish()
-            a.PStart(Address, "2000")
+            equipo.PFinish()
+            equipo.PStart(Address, "2000")
             ' A new connection is activated once more, even when the last one ended by a reset.
             timers.unaVezConectado = False
             timers.timerConnect.Enabled = True
         Else
-            ' 16 is the critical icon style.
-            MsgBox("IP no válida", 16, "Validación de IP")
+            MsgBox("IP no válida", MsgBoxStyle.Critical, "Validación de IP")
         End If
     End Sub
 
     Public Sub disconnect()
         On Error Resume Next
-        connectionState = 0
+        connectionState = ConnectionStates.disconnected
         timers.timerUpdateVum.Enabled = False
         timers.ContDesconectado = 0
         timers.unaVezConectado = False
 
-        ' Closure signals 1 to 22 are cleared before the state drops to 0.
+        ' Closure signals 1 to 22 are cleared before the state drops to disconnected.
         For i As Integer = 1 To 22
             mat2.signalOff(i)  ' limpiamos matrices de cierres
         Next
 
-        main2.setState(0)
+        main2.setState(ConnectionStates.disconnected)
         ' The link is closed only after timers and state are reset.
-        a.PFinish()
+        equipo.PFinish()
     End Sub
 
     ''' <summary>
-    ''' Turns on the level-meter and DSP-ready timers and sets state 2 (connected).
+    ''' Turns on the level-meter and DSP-ready timers and sets Syncing.
     ''' </summary>
     Public Sub activate()
         On Error Resume Next
         timers.timerUpdateVum.Enabled = True
-        main2.setState(2)
+        main2.setState(ConnectionStates.Syncing)
         timers.timerDSPReady.Enabled = True
     End Sub
 
@@ -195,86 +194,86 @@ Module Connection
 
         ' The values come from the unit's copy only while it is connected and synchronised; any
         ' other time every read fails and would leave 0 in its slot.
-        If Not a.FbDSPActivo(estado) Or estado <> a.OK Then Exit Sub
+        If Not equipo.FbDSPActivo(estado) Or estado <> equipo.OK Then Exit Sub
 
         For i As Integer = 1 To 8           ' 8 canales de entrada
-            a.PGetGananciaCFE(i, ok, inGains(i))            ' ganancia entrada
+            equipo.PGetGananciaCFE(i, ok, inGains(i))            ' ganancia entrada
             For j As Integer = 1 To 7       ' 7 secciones de Eq
                 tempHMI = mdlVarCobraNet.OID_EntradaEqGanancia(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 inEq(i, j, 1) = adB2(sValor) ' ganancia
                 tempHMI = mdlVarCobraNet.OID_EntradaEqFrequencia(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 inEq(i, j, 2) = aFreq(sValor) ' frecuencia
                 tempHMI = mdlVarCobraNet.OID_EntradaEqBandwidth(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 ' aBndw needs this section's gain and frequency, so slots 1 and 2 must be
                 ' converted before slot 3.
                 inEq(i, j, 3) = aBndw(sValor, inEq(i, j, 1), inEq(i, j, 2)) ' bandwidth
             Next j
             tempHMI = mdlVarCobraNet.OID_Compressor_ThresHold(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             compresor(i, 1) = mdlVarCobraNet.aThresHold(sValor)
             tempHMI = mdlVarCobraNet.OID_Compressor_Ratio(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             compresor(i, 2) = mdlVarCobraNet.aRatio(sValor)
             tempHMI = mdlVarCobraNet.OID_Compressor_Attack(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             compresor(i, 3) = mdlVarCobraNet.aAttack(sValor)
             tempHMI = mdlVarCobraNet.OID_Compressor_Release(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             compresor(i, 4) = mdlVarCobraNet.aAttack(sValor)
             tempHMI = mdlVarCobraNet.OID_Compressor_SoftKnee(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             compresor(i, 5) = mdlVarCobraNet.aSoftKnee(sValor)
             tempHMI = mdlVarCobraNet.OID_Compressor_Bypass(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             ' Bypass is stored raw, and setAll writes it back through CInt only.
             compresor(i, 6) = sValor
         Next i
 
         For i As Integer = 1 To 8           ' 8 canales de salida
-            a.PGetGananciaCFS(i, ok, outGains(i))           ' ganancia salida
+            equipo.PGetGananciaCFS(i, ok, outGains(i))           ' ganancia salida
             For j As Integer = 1 To 7       ' 7 secciones de Eq
                 tempHMI = mdlVarCobraNet.OID_SalidaEqGanancia(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 outEq(i, j, 1) = adB2(sValor) ' ganancia
                 tempHMI = mdlVarCobraNet.OID_SalidaEqFrequencia(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 outEq(i, j, 2) = aFreq(sValor) ' frecuencia
                 tempHMI = mdlVarCobraNet.OID_SalidaEqBandwidth(i, j)
-                a.PGetDatoDSP(tempHMI, sValor, ok)
+                equipo.PGetDatoDSP(tempHMI, sValor, ok)
                 outEq(i, j, 3) = aBndw(sValor, outEq(i, j, 1), outEq(i, j, 2)) ' bandwidth
             Next j
             tempHMI = mdlVarCobraNet.OID_Limiter_ThresHold(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 1) = mdlVarCobraNet.aThresHold(sValor)
             tempHMI = mdlVarCobraNet.OID_Limiter_Ratio(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 2) = mdlVarCobraNet.aRatio(sValor)
             tempHMI = mdlVarCobraNet.OID_Limiter_Attack(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 3) = mdlVarCobraNet.aAttack(sValor)
             tempHMI = mdlVarCobraNet.OID_Limiter_Release(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 4) = mdlVarCobraNet.aAttack(sValor)
             tempHMI = mdlVarCobraNet.OID_Limiter_SoftKnee(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 5) = mdlVarCobraNet.aSoftKnee(sValor)
             tempHMI = mdlVarCobraNet.OID_Limiter_Bypass(i)
-            a.PGetDatoDSP(tempHMI, sValor, ok)
+            equipo.PGetDatoDSP(tempHMI, sValor, ok)
             limitador(i, 6) = sValor
         Next i
 
         For i As Integer = 1 To 16          ' salidas
-            a.PGetSalida(i, ok, outputRouting(i))           ' routing
+            equipo.PGetSalida(i, ok, outputRouting(i))           ' routing
         Next i
 
         For DestEntrada = 1 To 4
             For ContBus = 1 To 16
                 tempHMI = mdlVarCobraNet.OID_Mixer_Gain(DestEntrada, ContBus)
                 ' Mixer gain is stored unconverted in slot 1.
-                a.PGetDatoDSP(tempHMI, mixerIns(DestEntrada, ContBus, 1), ok)
+                equipo.PGetDatoDSP(tempHMI, mixerIns(DestEntrada, ContBus, 1), ok)
                 ' -100 is the sentinel checked here. At -100 the mute and solo flags keep whatever
                 ' they held. Otherwise the mute is cleared, and the solo flag is set only if the
                 ' bus has a solo, never cleared.
@@ -288,22 +287,22 @@ Module Connection
         Next DestEntrada
 
         For i As Integer = 1 To 8           ' 8 canales de entrada
-            a.PGetTono(i, tono(i, 2), ok)
+            equipo.PGetTono(i, tono(i, 2), ok)
             If tono(i, 2) <> -100 Then
                 tono(i, 4) = 0
             End If
         Next i
 
-        a.PGetTonoMaster(tonoMaster(1), ok)
+        equipo.PGetTonoMaster(tonoMaster(1), ok)
         If tonoMaster(1) <> -100 Then
             tonoMaster(2) = 0
         End If
 
-        a.PGetTonoFrec(tonoMaster(3), ok)
+        equipo.PGetTonoFrec(tonoMaster(3), ok)
 
         For i As Integer = 1 To 8           ' 8 canales de entrada
             tempHMI = mdlVarCobraNet.OID_Delay_Delay(i)
-            a.PGetDatoDSP(tempHMI, delay(i, 1), ok)
+            equipo.PGetDatoDSP(tempHMI, delay(i, 1), ok)
             ' A delay of 0 leaves flag 2 as it was. Any other value clears it. setAll sends 0
             ' while flag 2 is nonzero.
             If delay(i, 1) <> 0 Then
@@ -313,7 +312,7 @@ Module Connection
 
         ' leemos el ruido
         tempHMI = mdlVarCobraNet.OID_White_Noise
-        a.PGetDatoDSP(tempHMI, whiteNoise(1), ok)
+        equipo.PGetDatoDSP(tempHMI, whiteNoise(1), ok)
         ' Slot 2 becomes 1 exactly when the converted level is -100.
         whiteNoise(1) = aWhiteNoise(whiteNoise(1))
         If whiteNoise(1) = -100 Then
@@ -323,7 +322,7 @@ Module Connection
         End If
 
         tempHMI = mdlVarCobraNet.OID_Pink_Noise
-        a.PGetDatoDSP(tempHMI, pinkNoise(1), ok)
+        equipo.PGetDatoDSP(tempHMI, pinkNoise(1), ok)
         pinkNoise(1) = aPinkNoise(pinkNoise(1))
         If pinkNoise(1) = -100 Then
             pinkNoise(2) = 1
@@ -332,18 +331,18 @@ Module Connection
         End If
 
         For DireccionRed = 1 To 8
-            a.PGetBundleEntrada(DireccionRed, ok, sValor) ': read from mem
+            equipo.PGetBundleEntrada(DireccionRed, ok, sValor) ': read from mem
             ObjBundle.setBundleRx(DireccionRed, CInt(sValor))
         Next
 
         For DireccionRed = 1 To 4
-            a.PGetBundleSalida(DireccionRed, ok, sValor) ': read from mem
+            equipo.PGetBundleSalida(DireccionRed, ok, sValor) ': read from mem
             ObjBundle.setBundleTx(DireccionRed, CInt(sValor))
         Next
 
         For DireccionRed = 1 To 8
             For ContSub = 1 To 8
-                a.PGetRxSubMap(DireccionRed, ContSub, ok, sValor)
+                equipo.PGetRxSubMap(DireccionRed, ContSub, ok, sValor)
                 ' Device submap values below 33 all read as 0 (unassigned); higher values lose an
                 ' offset of 32. For example, 35 is stored as 3 and 20 as 0. setAll adds the 32
                 ' back, so values 1 to 32 never survive a round trip.
@@ -358,7 +357,7 @@ Module Connection
 
         For DireccionRed = 1 To 4
             For ContSub = 1 To 8
-                a.PGetTxSubMap(DireccionRed, ContSub, ok, sValor) ': read from mem
+                equipo.PGetTxSubMap(DireccionRed, ContSub, ok, sValor) ': read from mem
                 ' TX submaps carry no offset either way.
                 ObjBundle.setSubMapTx(DireccionRed, ContSub, sValor)
             Next
@@ -367,47 +366,47 @@ Module Connection
         For ContBus = 1 To 16
             ' tCierreAux is reused for all 16 closures, and its three fields are filled again on
             ' each pass.
-            a.PGetConfigCierres(ContBus, tCierreAux.Direccion, tCierreAux.Trigger, ok)
-            a.PGetCierre(ContBus, tCierreAux.Estado, ok)
+            equipo.PGetConfigCierres(ContBus, tCierreAux.Direccion, tCierreAux.Trigger, ok)
+            equipo.PGetCierre(ContBus, tCierreAux.Estado, ok)
             ObjMdlExpansion.updateCierre(ContBus, tCierreAux)
         Next
 
         Dim Habilitada As Boolean
         Dim Version As Integer
 
-        a.PGetAmplificador(Habilitada, Version)
+        equipo.PGetAmplificador(Habilitada, Version)
         ' Config slots used below: 0 is 485 comms, 1 amplifier, 2 24V attenuator, 3 automatic
         ' microphone handling, 4 attenuators, 5 advanced microphone.
         ObjMdlExpansion.updateVarConfigMdlExp(1, Habilitada)
 
-        a.PGetAtenuador24V(Habilitada, Version)
+        equipo.PGetAtenuador24V(Habilitada, Version)
         ObjMdlExpansion.updateVarConfigMdlExp(2, Habilitada)
 
-        a.PGetComunicaciones485(Habilitada, Version)
-        ' When Version comes back as a.ER_VERSION, the option is disabled and its config slot is
+        equipo.PGetComunicaciones485(Habilitada, Version)
+        ' When Version comes back as equipo.ER_VERSION, the option is disabled and its config slot is
         ' not updated. The amplifier and 24V attenuator reads above do not check Version.
-        If Version = a.ER_VERSION Then
+        If Version = equipo.ER_VERSION Then
             ObjMdlExpansion.EnableComunicaciones485(False)
         Else
             ObjMdlExpansion.updateVarConfigMdlExp(0, Habilitada)
         End If
 
-        a.PGetConfigGestionAutomaticaMicrofonos(Habilitada, Version)
-        If Version = a.ER_VERSION Then
+        equipo.PGetConfigGestionAutomaticaMicrofonos(Habilitada, Version)
+        If Version = equipo.ER_VERSION Then
             ObjMdlExpansion.EnableConfigMicA1(False)
         Else
             ObjMdlExpansion.updateVarConfigMdlExp(3, Habilitada)
         End If
 
-        a.PGetConfigAtenuadores(Habilitada, Version)
-        If Version = a.ER_VERSION Then
+        equipo.PGetConfigAtenuadores(Habilitada, Version)
+        If Version = equipo.ER_VERSION Then
             ObjMdlExpansion.EnableConfigAten(False)
         Else
             ObjMdlExpansion.updateVarConfigMdlExp(4, Habilitada)
         End If
 
-        a.PGetEnableMicAvan(Habilitada, Version)
-        If Version = a.ER_VERSION Then
+        equipo.PGetEnableMicAvan(Habilitada, Version)
+        If Version = equipo.ER_VERSION Then
             ObjMdlExpansion.EnableParamMicAvan(False)
         Else
             ObjMdlExpansion.updateVarConfigMdlExp(5, Habilitada)
@@ -417,11 +416,11 @@ Module Connection
 
 
         For Micro As Integer = 1 To 16
-            a.PGetParamMicAvan(Micro, parActivo, parCompresor, parGanaMinima, parGanaMaxima, parThresHold, parRatio, parIndirec, Version)
+            equipo.PGetParamMicAvan(Micro, parActivo, parCompresor, parGanaMinima, parGanaMaxima, parThresHold, parRatio, parIndirec, Version)
 
             ' Version is overwritten by each PGetParamMicAvan call, so every microphone is judged
             ' on its own reply.
-            If Version <> a.ER_VERSION Then
+            If Version <> equipo.ER_VERSION Then
                 ObjMdlExpansion.updateParamMicAvan(Micro, parActivo, parCompresor, parGanaMinima, parGanaMaxima, parThresHold, parRatio, parIndirec)
             End If
         Next
@@ -431,7 +430,7 @@ Module Connection
 
         ' Panels are refreshed last, so they show the complete read; a unit lost during the read
         ' leaves a partial one, which is not shown.
-        If Not a.FbDSPActivo(estado) Or estado <> a.OK Then Exit Sub
+        If Not equipo.FbDSPActivo(estado) Or estado <> equipo.OK Then Exit Sub
         updatePanels()
     End Sub
 
@@ -448,64 +447,64 @@ Module Connection
 
         ' entradas
         For i As Integer = 1 To 8           ' 8 canales de entrada
-            a.PSetGananciaCFE(i, CInt(inGains(i)), ok)                       ' ganancia entrada
+            equipo.PSetGananciaCFE(i, CInt(inGains(i)), ok)                       ' ganancia entrada
             For j As Integer = 1 To 7       ' 7 secciones de Eq         
                 Direccion = mdlVarCobraNet.OID_EntradaEqGanancia(i, j)
                 Valor = CInt(aPV(inEq(i, j, 1)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
                 Direccion = mdlVarCobraNet.OID_EntradaEqFrequencia(i, j)
                 Valor = CInt(aFreqPuntoFijo(inEq(i, j, 2)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
                 Direccion = mdlVarCobraNet.OID_EntradaEqBandwidth(i, j)
                 ' The argument order here is (bandwidth, frequency, gain). That is not the order
                 ' aBndw takes on read (raw, gain, frequency).
                 Valor = CInt(aBndwPuntoFijo(inEq(i, j, 3), inEq(i, j, 2), inEq(i, j, 1)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
             Next j
             Direccion = mdlVarCobraNet.OID_Compressor_ThresHold(i)
-            a.PSetDatoDSP(Direccion, CInt(aThresHoldPuntoFijo(compresor(i, 1))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aThresHoldPuntoFijo(compresor(i, 1))), ok)
             Direccion = mdlVarCobraNet.OID_Compressor_Ratio(i)
-            a.PSetDatoDSP(Direccion, CInt(aRatioPuntoFijo(compresor(i, 2))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aRatioPuntoFijo(compresor(i, 2))), ok)
             Direccion = mdlVarCobraNet.OID_Compressor_Attack(i)
-            a.PSetDatoDSP(Direccion, CInt(aAttackPuntoFijo(compresor(i, 3))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aAttackPuntoFijo(compresor(i, 3))), ok)
             Direccion = mdlVarCobraNet.OID_Compressor_Release(i)
-            a.PSetDatoDSP(Direccion, CInt(aReleasePuntoFijo(compresor(i, 4))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aReleasePuntoFijo(compresor(i, 4))), ok)
             Direccion = mdlVarCobraNet.OID_Compressor_SoftKnee(i)
-            a.PSetDatoDSP(Direccion, CInt(aSoftKneePuntoFijo(compresor(i, 5))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aSoftKneePuntoFijo(compresor(i, 5))), ok)
             Direccion = mdlVarCobraNet.OID_Compressor_Bypass(i)
-            a.PSetDatoDSP(Direccion, CInt(compresor(i, 6)), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(compresor(i, 6)), ok)
         Next i
 
         For i As Integer = 1 To 8           ' 8 canales de salida
-            a.PSetGananciaCFS(i, CInt(outGains(i)), ok)           ' ganancia salida
+            equipo.PSetGananciaCFS(i, CInt(outGains(i)), ok)           ' ganancia salida
             For j As Integer = 1 To 7       ' 7 secciones de Eq         
                 Direccion = mdlVarCobraNet.OID_SalidaEqGanancia(i, j)
                 Valor = CInt(aPV(outEq(i, j, 1)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
                 Direccion = mdlVarCobraNet.OID_SalidaEqFrequencia(i, j)
                 Valor = CInt(aFreqPuntoFijo(outEq(i, j, 2)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
                 Direccion = mdlVarCobraNet.OID_SalidaEqBandwidth(i, j)
                 Valor = CInt(aBndwPuntoFijo(outEq(i, j, 3), outEq(i, j, 2), outEq(i, j, 1)))
-                a.PSetDatoDSP(Direccion, Valor, ok)
+                equipo.PSetDatoDSP(Direccion, Valor, ok)
             Next j
             Direccion = mdlVarCobraNet.OID_Limiter_ThresHold(i)
-            a.PSetDatoDSP(Direccion, CInt(aThresHoldPuntoFijo(limitador(i, 1))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aThresHoldPuntoFijo(limitador(i, 1))), ok)
             Direccion = mdlVarCobraNet.OID_Limiter_Ratio(i)
-            a.PSetDatoDSP(Direccion, CInt(aRatioPuntoFijo(limitador(i, 2))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aRatioPuntoFijo(limitador(i, 2))), ok)
             Direccion = mdlVarCobraNet.OID_Limiter_Attack(i)
-            a.PSetDatoDSP(Direccion, CInt(aAttackPuntoFijo(limitador(i, 3))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aAttackPuntoFijo(limitador(i, 3))), ok)
             Direccion = mdlVarCobraNet.OID_Limiter_Release(i)
-            a.PSetDatoDSP(Direccion, CInt(aReleasePuntoFijo(limitador(i, 4))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aReleasePuntoFijo(limitador(i, 4))), ok)
             Direccion = mdlVarCobraNet.OID_Limiter_SoftKnee(i)
-            a.PSetDatoDSP(Direccion, CInt(aSoftKneePuntoFijo(limitador(i, 5))), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(aSoftKneePuntoFijo(limitador(i, 5))), ok)
             Direccion = mdlVarCobraNet.OID_Limiter_Bypass(i)
-            a.PSetDatoDSP(Direccion, CInt(limitador(i, 6)), ok)
+            equipo.PSetDatoDSP(Direccion, CInt(limitador(i, 6)), ok)
         Next i
 
         ' salidas/expansiones/canalfiltrado
         For i As Integer = 1 To 16              ' salidas
-            a.PSetSalida(i, outputRouting(i), ok)           ' routing
+            equipo.PSetSalida(i, outputRouting(i), ok)           ' routing
         Next i
 
         ' Seteamos los buses de mixer
@@ -517,12 +516,12 @@ Module Connection
                 ' operand. Any of the three cases writes 0.
                 If mixerIns(DestEntrada, ContBus, 2) <> 0 Or mixerOuts(DestEntrada, 2) <> 0 Or (Not anySoloMixer(DestEntrada) = 0 And mixerIns(DestEntrada, ContBus, 3) = 0) Then
                     'mute de entrada o de salida o si hay algun solo y este no lo tiene desactivado
-                    a.PSetDatoDSP(tempHMI, 0, ok)
+                    equipo.PSetDatoDSP(tempHMI, 0, ok)
                 Else
                     ' Slot 1 of the input is multiplied by slot 1 of the bus output. CInt rounds
                     ' half to even, so 2.5 becomes 2. A product beyond Integer range raises, and
                     ' On Error Resume Next then skips this write.
-                    a.PSetDatoDSP(tempHMI, CInt(mixerIns(DestEntrada, ContBus, 1) * mixerOuts(DestEntrada, 1)), ok)
+                    equipo.PSetDatoDSP(tempHMI, CInt(mixerIns(DestEntrada, ContBus, 1) * mixerOuts(DestEntrada, 1)), ok)
                 End If
             Next ContBus
         Next DestEntrada
@@ -531,19 +530,19 @@ Module Connection
         For DireccionRed As Integer = 1 To 8
             tempHMI = mdlVarCobraNet.OID_Delay_Delay(DireccionRed)
             If delay(DireccionRed, 2) <> 0 Then
-                a.PSetDatoDSP(tempHMI, 0, ok)
+                equipo.PSetDatoDSP(tempHMI, 0, ok)
             Else
-                a.PSetDatoDSP(tempHMI, CInt(delay(DireccionRed, 1)), ok) ' metemos el dato por la direccion de red que procese
+                equipo.PSetDatoDSP(tempHMI, CInt(delay(DireccionRed, 1)), ok) ' metemos el dato por la direccion de red que procese
             End If
         Next
 
         'Bundles
         For DireccionRed As Integer = 1 To 8
-            a.PSetBundleEntrada(DireccionRed, ObjBundle.getBundleRx(DireccionRed), ok) ': WRITE TO MEM
+            equipo.PSetBundleEntrada(DireccionRed, ObjBundle.getBundleRx(DireccionRed), ok) ': WRITE TO MEM
         Next DireccionRed
 
         For DireccionRed As Integer = 1 To 4
-            a.PSetBundleSalida(DireccionRed, ObjBundle.getBundleTx(DireccionRed), ok) ': WRITE TO MEM
+            equipo.PSetBundleSalida(DireccionRed, ObjBundle.getBundleTx(DireccionRed), ok) ': WRITE TO MEM
         Next DireccionRed
 
         '**********************************
@@ -554,9 +553,9 @@ Module Connection
                 ' Mirrors the read: 0 is sent as 0, anything else gets 32 added. For example, 3 is
                 ' sent as 35.
                 If ObjBundle.getSubMapRx(DireccionRed, ContSub) = 0 Then
-                    a.PSetRxSubMap(DireccionRed, ContSub, 0, ok)
+                    equipo.PSetRxSubMap(DireccionRed, ContSub, 0, ok)
                 Else
-                    a.PSetRxSubMap(DireccionRed, ContSub, ObjBundle.getSubMapRx(DireccionRed, ContSub) + 32, ok)
+                    equipo.PSetRxSubMap(DireccionRed, ContSub, ObjBundle.getSubMapRx(DireccionRed, ContSub) + 32, ok)
                 End If
             Next ContSub
         Next DireccionRed
@@ -566,7 +565,7 @@ Module Connection
         '**********************************
         For DireccionRed As Integer = 1 To 4
             For ContSub As Integer = 1 To 8
-                a.PSetTxSubMap(DireccionRed, ContSub, ObjBundle.getSubMapTx(DireccionRed, ContSub), ok)
+                equipo.PSetTxSubMap(DireccionRed, ContSub, ObjBundle.getSubMapTx(DireccionRed, ContSub), ok)
             Next
         Next
 
@@ -594,7 +593,7 @@ Module Connection
     ''' <summary>
     ''' The closure number and state are passed through unchanged.
     ''' </summary>
-    Private Sub a_CierreEntradaActivo(ByVal Cierre As Integer, ByVal Activo As Boolean) Handles a.CierreEntradaActivo
+    Private Sub equipo_CierreEntradaActivo(ByVal Cierre As Integer, ByVal Activo As Boolean) Handles equipo.CierreEntradaActivo
         ObjMdlExpansion.RefrescaCierresAddres_Entrada(Cierre, Activo)
     End Sub
 

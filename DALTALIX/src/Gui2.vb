@@ -562,7 +562,7 @@ Public Class GUI2
 			infoLabel.ForeColor = Color.Green
 			' The device reports whether the expansion module is present. This must run after
 			' enabledButtons, which enables the expansion button unconditionally.
-			Connection.a.PGetModExpansionIn(mdlExpansion, ok)
+			Connection.equipo.PGetModExpansionIn(mdlExpansion, ok)
 			mdlExpansionButton.Enabled = mdlExpansion
 		End If
 		' The new state is stored only after every control has been updated for it.
@@ -592,7 +592,7 @@ Public Class GUI2
 
 	Private Sub presetButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles presetButton.Click
 		On Error Resume Next
-		Call Connection.a.PSetPreset(True, ok)
+		Call Connection.equipo.PSetPreset(True, ok)
 	End Sub
 
 	Private Sub BorrarPreset_click(ByVal sender As Object, ByVal e As EventArgs) Handles borraPresetButton.Click
@@ -606,7 +606,7 @@ Public Class GUI2
 			If IsNumeric(respuesta) AndAlso respuesta = 8375 Then
 				' False here restores the device defaults, where the preset button passes True
 				' to store the current preset.
-				Call Connection.a.PSetPreset(False, ok)
+				Call Connection.equipo.PSetPreset(False, ok)
 			Else
 				MsgBox("Contraseña Incorrecta", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "DALTALIX Equalizer")
 			End If
@@ -621,7 +621,7 @@ Public Class GUI2
 		respuesta = InputBox("Contraseña", "DALTALIX Equalizer", "0000")
 		If respuesta <> "" Then
 			If IsNumeric(respuesta) AndAlso respuesta = 8375 Then
-				Call Connection.a.PSetReset(ok)
+				Call Connection.equipo.PSetReset(ok)
 				' After a device reset the window is put back into the disconnected state and
 				' must be connected again.
 				Call main2.setState(ConnectionStates.disconnected)
@@ -641,9 +641,9 @@ Public Class GUI2
 			Call timers.timerUpdateVum.Stop()
 			timers.timerUpdateVum = Nothing
 		End If
-		Call Connection.a.PFinish()
-		Call Connection.a.Close()
-		Connection.a = Nothing
+		Call Connection.equipo.PFinish()
+		Call Connection.equipo.Close()
+		Connection.equipo = Nothing
 		' Passing -1 to showPanel is the call made on close.
 		Call showPanel(-1)
 		End

@@ -106,7 +106,7 @@ Module Module1
         initializeBundleControls()
         initializeMdlExpansionControls()
 
-        connectionState = 0
+        connectionState = ConnectionStates.disconnected
         ' connectionState is reset before the timer is enabled.
         timerCheckConnection.Enabled = True
 
@@ -115,7 +115,7 @@ Module Module1
         initializeMixerControl()
         initializeOutputControl()
 
-        main2.setState(0)
+        main2.setState(ConnectionStates.disconnected)
 
         ipbox.Parent = main2
         ' Left edge is 810 - 140 = 670 px, with width 90 and height 20.

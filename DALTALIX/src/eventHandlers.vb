@@ -15,7 +15,7 @@ Module eventHandlers
                 updatePanel("inControlGain", j)
             End If
             If main2.autoAssign.Checked = True Then
-                a.PSetGananciaCFE(j, inGains(j), ok)
+                equipo.PSetGananciaCFE(j, inGains(j), ok)
             End If
 
             If main2.autoSave.Checked = True Then
@@ -29,7 +29,7 @@ Module eventHandlers
             End If
 
             If main2.autoAssign.Checked = True Then
-                a.PSetGananciaCFS(j, outGains(j), ok)
+                equipo.PSetGananciaCFS(j, outGains(j), ok)
 
             End If
 
@@ -44,7 +44,7 @@ Module eventHandlers
             ' Selection is one-based, so the first entry is stored as 0.
             outputRouting(j) = mat2.getLine(j).Selection - 1
             If main2.autoAssign.Checked = True Then
-                a.PSetSalida(j, outputRouting(j), ok)
+                equipo.PSetSalida(j, outputRouting(j), ok)
 
             End If
             If main2.autoSave.Checked = True Then
@@ -68,7 +68,7 @@ Module eventHandlers
                 If tono(canal, 4) Then
 
                 Else
-                    a.PSetTono(canal, tono(canal, 2), ok)
+                    equipo.PSetTono(canal, tono(canal, 2), ok)
 
                 End If
 
@@ -80,14 +80,14 @@ Module eventHandlers
                 ' Mute sends -100 in place of the level, and tono(canal, 2) keeps the real level.
                 tono(canal, 4) = 1
                 If main2.autoAssign.Checked = True Then
-                    a.PSetTono(canal, -100, ok)
+                    equipo.PSetTono(canal, -100, ok)
 
                 End If
 
             Else
                 tono(canal, 4) = 0
                 If main2.autoAssign.Checked = True Then
-                    a.PSetTono(canal, tono(canal, 2), ok)
+                    equipo.PSetTono(canal, tono(canal, 2), ok)
 
                 End If
 
@@ -109,7 +109,7 @@ Module eventHandlers
                 If tonoMaster(2) Then
 
                 Else
-                    a.PSetTonoMaster(tonoMaster(1), ok)
+                    equipo.PSetTonoMaster(tonoMaster(1), ok)
 
                 End If
 
@@ -120,14 +120,14 @@ Module eventHandlers
                 tonoMaster(param) = 1
 
                 If main2.autoAssign.Checked = True Then
-                    a.PSetTonoMaster(-100, ok)
+                    equipo.PSetTonoMaster(-100, ok)
 
                 End If
 
             Else
                 tonoMaster(param) = 0
                 If main2.autoAssign.Checked = True Then
-                    a.PSetTonoMaster(tonoMaster(1), ok)
+                    equipo.PSetTonoMaster(tonoMaster(1), ok)
 
                 End If
 
@@ -139,7 +139,7 @@ Module eventHandlers
             ' The frequency is sent whether or not the master is muted.
             tonoMaster(param) = ton.getFreq
             If main2.autoAssign.Checked = True Then
-                a.PSetTonoFrec(tonoMaster(3), ok)
+                equipo.PSetTonoFrec(tonoMaster(3), ok)
 
             End If
 
@@ -158,7 +158,7 @@ Module eventHandlers
                 If delay(canal, 2) Then
 
                 Else
-                    a.PSetDatoDSP(tempHMI, delay(canal, 1), ok)
+                    equipo.PSetDatoDSP(tempHMI, delay(canal, 1), ok)
 
                 End If
 
@@ -167,13 +167,13 @@ Module eventHandlers
             If outControls(canal).delay.getBypass Then
                 ' Bypass sends 0, as setAll does while the flag is set.
                 delay(canal, param) = 1
-                If main2.autoAssign.Checked = True Then a.PSetDatoDSP(OID_Delay_Delay(canal), 0, ok)
+                If main2.autoAssign.Checked = True Then equipo.PSetDatoDSP(OID_Delay_Delay(canal), 0, ok)
             Else
                 ' Clearing the flag resends the stored delay from delay(canal, 1).
                 delay(canal, param) = 0
                 If main2.autoAssign.Checked = True Then
                     tempHMI = OID_Delay_Delay(canal)
-                    a.PSetDatoDSP(tempHMI, delay(canal, 1), ok)
+                    equipo.PSetDatoDSP(tempHMI, delay(canal, 1), ok)
 
                 End If
 
@@ -202,9 +202,9 @@ Module eventHandlers
                 tempHMI = OID_White_Noise()
                 If whiteNoise(2) = 1 Then
                     ' Mute sends 0 in place of the converted gain.
-                    a.PSetDatoDSP(tempHMI, 0, ok)
+                    equipo.PSetDatoDSP(tempHMI, 0, ok)
                 Else
-                    a.PSetDatoDSP(tempHMI, aWhiteNoisePuntoFijo(whiteNoise(1)), ok)
+                    equipo.PSetDatoDSP(tempHMI, aWhiteNoisePuntoFijo(whiteNoise(1)), ok)
                 End If
             End If
 
@@ -219,9 +219,9 @@ Module eventHandlers
             If main2.autoAssign.Checked = True Then
                 tempHMI = OID_Pink_Noise()
                 If pinkNoise(2) = 1 Then
-                    a.PSetDatoDSP(tempHMI, 0, ok)
+                    equipo.PSetDatoDSP(tempHMI, 0, ok)
                 Else
-                    a.PSetDatoDSP(tempHMI, aPinkNoisePuntoFijo(pinkNoise(1)), ok)
+                    equipo.PSetDatoDSP(tempHMI, aPinkNoisePuntoFijo(pinkNoise(1)), ok)
                 End If
             End If
 
@@ -242,9 +242,9 @@ Module eventHandlers
             If Value > 0 Then
                 Value = Value + 32
             End If
-            a.PSetRxSubMap(Bundle, Canal, Value, ok)
+            equipo.PSetRxSubMap(Bundle, Canal, Value, ok)
         Else
-            a.PSetTxSubMap(Bundle, Canal, Value, ok)
+            equipo.PSetTxSubMap(Bundle, Canal, Value, ok)
 
         End If
 
@@ -253,9 +253,9 @@ Module eventHandlers
     Sub BundleChanged(ByVal Rx As Boolean, ByVal Bundle As Integer, ByVal Value As Integer)
 
         If Rx Then
-            a.PSetBundleEntrada(Bundle, Value, ok)
+            equipo.PSetBundleEntrada(Bundle, Value, ok)
         Else
-            a.PSetBundleSalida(Bundle, Value, ok)
+            equipo.PSetBundleSalida(Bundle, Value, ok)
         End If
 
     End Sub
@@ -266,7 +266,7 @@ Module eventHandlers
         ' because an error was skipped, the message still shows.
         Dim Valor As Integer
 
-        a.PSetCierre(Indice, Estado, Valor)
+        equipo.PSetCierre(Indice, Estado, Valor)
 
         If Valor <> 1 Then
             MsgBox("Fallo de comunicacion", MsgBoxStyle.OkOnly)
@@ -278,7 +278,7 @@ Module eventHandlers
         On Error Resume Next
         Dim Valor As Integer
 
-        a.PSetConfigCierres(Indice, Direccion, Nivel, Valor)
+        equipo.PSetConfigCierres(Indice, Direccion, Nivel, Valor)
 
         If Valor <> 1 Then
             MsgBox("Fallo de comunicacion", MsgBoxStyle.OkOnly)
@@ -290,8 +290,8 @@ Module eventHandlers
         On Error Resume Next
         Dim OK2 As Integer
 
-        a.PSetAmplificador(Valor, OK2)
-        If OK2 <> a.OK Then
+        equipo.PSetAmplificador(Valor, OK2)
+        If OK2 <> equipo.OK Then
             MsgBox("Fallo de Comunición", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
         End If
 
@@ -301,8 +301,8 @@ Module eventHandlers
         On Error Resume Next
         Dim OK2 As Integer
 
-        a.PSetAtenuador24V(Valor, OK2)
-        If OK2 <> a.OK Then
+        equipo.PSetAtenuador24V(Valor, OK2)
+        If OK2 <> equipo.OK Then
             MsgBox("Fallo de Comunición", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
         End If
     End Sub
@@ -311,8 +311,8 @@ Module eventHandlers
         On Error Resume Next
         Dim OK2 As Integer
 
-        a.PSetComunicaciones485(Valor, OK2)
-        If OK2 <> a.OK Then
+        equipo.PSetComunicaciones485(Valor, OK2)
+        If OK2 <> equipo.OK Then
             MsgBox("Fallo de comunicación", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
         End If
     End Sub
@@ -325,9 +325,9 @@ Module eventHandlers
         ' still locks or unlocks the closure GUI.
         Dim i As Integer = 16
 
-        a.PSetConfigGestionAutomaticaMicrofonos(Valor, OK)
+        equipo.PSetConfigGestionAutomaticaMicrofonos(Valor, OK)
 
-        If OK <> a.OK Then
+        If OK <> equipo.OK Then
             MsgBox("Fallo de comunicación", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
             Exit Sub
         Else
@@ -348,9 +348,9 @@ Module eventHandlers
                     Estado.Trigger = False
                     Estado.Estado = False
 
-                    a.PSetConfigCierres(i, Estado.Direccion, Estado.Trigger, OK)
+                    equipo.PSetConfigCierres(i, Estado.Direccion, Estado.Trigger, OK)
 
-                    If OK <> a.OK Then
+                    If OK <> equipo.OK Then
                         MsgBox("Fallo de comunicación", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
                         ' Leaving early keeps i below 16, so BloqueaGUICierres is skipped. The
                         ' exception is a failure on closure 16.
@@ -374,9 +374,9 @@ Module eventHandlers
         On Error Resume Next
         Dim OK As Integer
 
-        a.PSetConfigAtenuadores(Valor, OK)
+        equipo.PSetConfigAtenuadores(Valor, OK)
 
-        If OK <> a.OK Then
+        If OK <> equipo.OK Then
             MsgBox("Fallo de comunicación.", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
         End If
     End Sub
@@ -388,9 +388,9 @@ Module eventHandlers
         ' The GUI is switched before the send, so it changes even if the send fails.
         ObjMdlExpansion.EnableParamMicAvan(Valor)
 
-        a.PSetEnableMicAvan(Valor, OK)
+        equipo.PSetEnableMicAvan(Valor, OK)
 
-        If OK <> a.OK Then
+        If OK <> equipo.OK Then
             MsgBox("Fallo de comunicación.", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
         End If
     End Sub
@@ -399,9 +399,9 @@ Module eventHandlers
         On Error Resume Next
         Dim OK As Integer
 
-        a.PSetParamMicAvan(idCierre, enableC, aten, entr, pri, cierreS, subMapC, salidaC, OK)
+        equipo.PSetParamMicAvan(idCierre, enableC, aten, entr, pri, cierreS, subMapC, salidaC, OK)
 
-        If OK <> a.OK Then
+        If OK <> equipo.OK Then
             MsgBox("Fallo de comunicación.", MsgBoxStyle.Information, "Fabrikam Sonido S.A.")
             Exit Sub
         End If
@@ -419,7 +419,7 @@ Module eventHandlers
         inGains(i) = inControls(i).gainControl.Value
         updatePanel("inGain", i)
         If main2.autoAssign.Checked = True Then
-            a.PSetGananciaCFE(i, inGains(i), ok)
+            equipo.PSetGananciaCFE(i, inGains(i), ok)
         End If
         If main2.autoSave.Checked = True Then
             save("inGain", i, 0, 0)
@@ -431,7 +431,7 @@ Module eventHandlers
         outGains(i) = outControls(i).gainControl.Value
         updatePanel("outGain", i)
         If main2.autoAssign.Checked = True Then
-            a.PSetGananciaCFS(i, outGains(i), ok)
+            equipo.PSetGananciaCFS(i, outGains(i), ok)
         End If
         If main2.autoSave.Checked = True Then
             save("outGain", i, 0, 0)
@@ -470,7 +470,7 @@ Module eventHandlers
                     Exit Sub
 
             End Select
-            a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
         If main2.autoSave.Checked = True Then
@@ -507,7 +507,7 @@ Module eventHandlers
                 Case Else
                     Exit Sub
             End Select
-            a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
         If main2.autoSave.Checked = True Then
@@ -519,38 +519,32 @@ Module eventHandlers
         ' All three band values are re-read and sent on every change, so the param argument is not
         ' used.
         inEq(eq, band, 1) = inControls(eq).equalizer.getBand(band).getGain
-        ' This local a hides the a used elsewhere in the module, which is why the calls below go
-        ' through Connection.a.
-        Dim a As Integer
         Dim Datofijo As Double
 
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_EntradaEqGanancia(eq, band)
             Datofijo = aPV(inEq(eq, band, 1))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
 
         End If
-        a = 1
         inEq(eq, band, 2) = inControls(eq).equalizer.getBand(band).getFreq
 
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_EntradaEqFrequencia(eq, band)
             Datofijo = aFreqPuntoFijo(inEq(eq, band, 2))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
-        a = 2
         ' Bandwidth is converted from the band's bandwidth, frequency and gain together. Gain and
         ' frequency must therefore be stored before this line.
         inEq(eq, band, 3) = inControls(eq).equalizer.getBand(band).getBndw
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_EntradaEqBandwidth(eq, band)
             Datofijo = aBndwPuntoFijo(inEq(eq, band, 3), inEq(eq, band, 2), inEq(eq, band, 1))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
-        a = 3
         If main2.autoSave.Checked = True Then
             save("inEq", eq, band, 1)
             save("inEq", eq, band, 2)
@@ -561,36 +555,31 @@ Module eventHandlers
         On Error Resume Next
 
         outEq(eq, band, 1) = outControls(eq).equalizer.getBand(band).getGain
-        ' This local a hides the module-level a, so sends go through Connection.a.
-        Dim a As Integer
         Dim Datofijo As Double
 
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_SalidaEqGanancia(eq, band)
             Datofijo = aPV(outEq(eq, band, 1))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
-        a = 1
 
         outEq(eq, band, 2) = outControls(eq).equalizer.getBand(band).getFreq
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_SalidaEqFrequencia(eq, band)
             Datofijo = aFreqPuntoFijo(outEq(eq, band, 2))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
-        a = 2
 
         ' aBndwPuntoFijo needs the frequency and gain stored above, so this step must stay last.
         outEq(eq, band, 3) = outControls(eq).equalizer.getBand(band).getBndw
         If main2.autoAssign.Checked = True Then
             tempHMI = OID_SalidaEqBandwidth(eq, band)
             Datofijo = aBndwPuntoFijo(outEq(eq, band, 3), outEq(eq, band, 2), outEq(eq, band, 1))
-            Connection.a.PSetDatoDSP(tempHMI, Datofijo, ok)
+            equipo.PSetDatoDSP(tempHMI, Datofijo, ok)
 
         End If
-        a = 3
 
         If main2.autoSave.Checked = True Then
             save("outEq", eq, band, 1)
@@ -622,11 +611,11 @@ Module eventHandlers
             ' The input is sent as 0 in three cases: it is muted, the mixer output is muted, or
             ' some input in this mixer is soloed and this one is not.
             If CBool(mixerIns(mixer, input, 2)) Or CBool(mixerOuts(mixer, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, input, 3)) = 0) Then
-                a.PSetDatoDSP(tempHMI, 0, ok)
+                equipo.PSetDatoDSP(tempHMI, 0, ok)
             Else
                 ' The sent value is input gain times output gain. For example, 0.5 × 0.8 gives
                 ' 0.4.
-                a.PSetDatoDSP(tempHMI, mixerIns(mixer, input, 1) * mixerOuts(mixer, 1), ok)
+                equipo.PSetDatoDSP(tempHMI, mixerIns(mixer, input, 1) * mixerOuts(mixer, 1), ok)
             End If
 
         End If
@@ -648,7 +637,7 @@ Module eventHandlers
                     For i As Integer = 1 To 16
                         tempHMI = OID_Mixer_Gain(mixer, i)
 
-                        a.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
+                        equipo.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
                     Next
 
 
@@ -663,7 +652,7 @@ Module eventHandlers
                 For i As Integer = 1 To 16
                     tempHMI = OID_Mixer_Gain(mixer, i)
 
-                    a.PSetDatoDSP(tempHMI, 0, ok)
+                    equipo.PSetDatoDSP(tempHMI, 0, ok)
                 Next
 
             Else
@@ -673,7 +662,7 @@ Module eventHandlers
 
 
                     ' Unmuting resends the product, keeping muted and non-soloed inputs at 0.
-                    a.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
+                    equipo.PSetDatoDSP(tempHMI, If(CBool(mixerIns(mixer, i, 2)) Or (anySoloMixer(mixer) And CLng(mixerIns(mixer, i, 3)) = 0), 0, mixerIns(mixer, i, 1) * mixerOuts(mixer, 1)), ok)
                 Next
 
 

@@ -46,10 +46,10 @@ Module timers
         On Error Resume Next
 
 
-        If (a IsNot Nothing) Then
-            a.FbDSPActivo(daltalixState)
+        If (equipo IsNot Nothing) Then
+            equipo.FbDSPActivo(daltalixState)
 
-            If daltalixState = 1 Or daltalixState = 4 Then
+            If daltalixState = equipo.OK Or daltalixState = equipo.EQUIPO_SINCRONIZANDOSE Then
                 ContDesconectado = 0
                 ' Connection.activate runs once per connection. The flag is cleared only by the
                 ' disconnect timeout below.
@@ -62,8 +62,8 @@ Module timers
                 ContDesconectado += 1
 
             End If
-            ' After 99 consecutive ticks without state 1 or 4, at 30 ms each (about 3 s), the
-            ' device is marked inactive. Any ready tick resets the count.
+            ' After 99 consecutive ticks without OK or EQUIPO_SINCRONIZANDOSE, at 30 ms each (about
+            ' 3 s), the device is marked inactive. Any ready tick resets the count.
             If ContDesconectado = 99 Then
                 unaVezConectado = False
                 ContDesconectado = 0
@@ -85,13 +85,13 @@ Module timers
         For j As Integer = 1 To 4
             canPrint(j) = False
         Next
-        a.FbDSPActivo(daltalixState)
-        If daltalixState = 1 And main2.autoAssign.Checked Then
+        equipo.FbDSPActivo(daltalixState)
+        If daltalixState = equipo.OK And main2.autoAssign.Checked Then
             For i As Integer = 1 To 16
 
                 'vumetros entrada
 
-                a.PGetVumetroCE(i, ok, val)
+                equipo.PGetVumetroCE(i, ok, val)
                 If val < -30 Then
                     mat2.signalOff(i)
                 Else
@@ -123,7 +123,7 @@ Module timers
             For i As Integer = 1 To 16
 
                 'vumetros salidas
-                a.PGetVumetroCS(i, ok, val)
+                equipo.PGetVumetroCS(i, ok, val)
 
                 If val < -30 Then
                     mat2.getLine(i).TitleColor = Color.Gray
@@ -156,10 +156,11 @@ Module timers
     End Sub
     Private Sub timerDSPReady_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timerDSPReady.Tick
         On Error Resume Next
-        a.FbDSPActivo(daltalixState)
-        If daltalixState = 1 Then
+        equipo.FbDSPActivo(daltalixState)
+        If daltalixState = equipo.OK Then
             ' This timer is disabled before the state change, so the handoff to timerLecturaDALTALIX
-            ' happens once. Only state 1 counts here, while timerConnect also accepts 4.
+            ' happens once. Only OK counts here, while timerConnect also accepts
+            ' EQUIPO_SINCRONIZANDOSE.
             timerDSPReady.Enabled = False
             main2.setState(State.Leyendo)
             timerLecturaDALTALIX.Enabled = True
@@ -168,8 +169,8 @@ Module timers
     End Sub
     Private Sub timerLecturaDALTALIX_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timerLecturaDALTALIX.Tick
         On Error Resume Next
-        a.FbDSPActivo(daltalixState)
-        If daltalixState = 1 Then
+        equipo.FbDSPActivo(daltalixState)
+        If daltalixState = equipo.OK Then
             ' This timer is disabled before reading, so readParamsFromDALTALIX runs once per enable.
             timerLecturaDALTALIX.Enabled = False
             readParamsFromDALTALIX()

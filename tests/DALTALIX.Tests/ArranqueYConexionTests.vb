@@ -98,7 +98,7 @@ Public Class ConexionTests
             ' Once the library has lost the unit, and before the window says so, Cargar Estado
             ' reads nothing: the values stay as they were.
             Dim estado As Integer
-            Assert.True(Programa.Cumple(Function() Not Connection.a.FbDSPActivo(estado), 30))
+            Assert.True(Programa.Cumple(Function() Not Connection.equipo.FbDSPActivo(estado), 30))
             Assert.True(Programa.UI(Function() Programa.Control(Of Button)("Cargar Estado DALTALIX").Enabled))
             Programa.Pulsa("Cargar Estado DALTALIX")
             Assert.Equal(-6.0, Programa.UI(Function() inGains(2)))
